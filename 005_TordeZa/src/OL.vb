@@ -1,0 +1,30 @@
+Imports System.Runtime.InteropServices
+''' <summary>
+''' Outlook Klasse 
+''' </summary>
+''' <remarks></remarks>
+Public Class OL
+
+    ''' <summary>
+    ''' Bereitet das Outlook Objekt zur Bedienung vor
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub New()
+        System.Threading.Thread.CurrentThread.SetApartmentState(Threading.ApartmentState.STA)
+    End Sub
+
+    ''' <summary>
+    ''' Hollt den das Outlook Objekt aus dem Windows Prozeßen. Wenn Outllok nicht läuft wird oder nicht zur verfügung sthet, wird es gestartet 
+    ''' </summary>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Shared Function GetOrCreateOutlookInstance() As Object
+        Dim outlookType As Type = Type.GetTypeFromProgID("Outlook.Application")
+        Try
+            Return Marshal.GetActiveObject("Outlook.Application")
+        Catch ex As Exception
+
+            Return Activator.CreateInstance(outlookType)
+        End Try
+    End Function
+End Class

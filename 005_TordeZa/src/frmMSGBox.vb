@@ -1,0 +1,69 @@
+Public Class frmMSGBox
+
+    Private closeElledexAfterDisplay As Boolean
+
+    Public Sub New(ByVal prompt As String, ByVal msgStyle As MsgBoxStyle, Optional ByVal closePhoneAfterDisplay As Boolean = False, Optional ByVal title As String = "")
+        InitializeComponent()
+
+        lblMsg.Text = prompt
+        Me.Prompt = prompt
+
+        If title.IsNotEmptyOrWhiteSpace Then
+            Text = title
+        End If
+
+        PerformLayout()
+        'show msg allwais on top (cause of it to be a logging msgbox and not absing those times to always have the actual exception
+        ' due to user having forgotten the displayed exception)
+        TopMost = True
+        TopMost = False 'this setting is needet to set the window over all other apps
+        Focus()
+        Me.closeElledexAfterDisplay = closePhoneAfterDisplay
+        ' Only a dialog that will shut the application down stays above other windows.
+        If closePhoneAfterDisplay Then
+            TopMost = True
+        End If
+    End Sub
+
+    Public Property Prompt As String
+
+    ''' <summary>
+    ''' The value is in milliseconds: 10000 gives the ten-second close.
+    ''' </summary>
+    Public Property TimeOutSecounds As Integer = 10000
+    ''' <summary>
+    ''' The interval is read once, when the form is built, so changing TimeOutSecounds
+    ''' afterwards does not alter it.
+    ''' </summary>
+    Public WithEvents timer As New Windows.Forms.Timer With {.Interval = TimeOutSecounds}
+
+    Private Sub SimpleButtonOK_Click(sender As Object, e As EventArgs) Handles SimpleButtonOK.Click
+        Me.Close()
+    End Sub
+
+
+    Private Sub timer_Tick(sender As Object, e As EventArgs) Handles timer.Tick
+        timer.Stop()
+        If closeElledexAfterDisplay Then
+
+            Common.DeactivateLogging = True
+
+            Application.Exit()
+        Else
+            Me.Close()
+        End If
+    End Sub
+
+    Private Sub SimpleButtonSendMail_Click(sender As Object, e As EventArgs) Handles SimpleButtonSendMail.Click
+        ' Stop followed by Start restarts the countdown, so the dialog gets the full interval
+        ' again after mailing.
+        timer.Stop()
+        Logging.SendMail()
+        timer.Start()
+    End Sub
+
+    Private Sub frmMSGBox_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        ' Counting starts when the form becomes visible, not when it is constructed.
+        timer.Start()
+    End Sub
+End Class
