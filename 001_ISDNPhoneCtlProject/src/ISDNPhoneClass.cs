@@ -15,7 +15,7 @@ namespace ISDNPhoneCtlProject
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FControl)]
     [ComSourceInterfaces("ISDNPhoneCtlProject.__ISDNPhone\0\0")]
-    public class ISDNPhoneClass : _ISDNPhone, ISDNPhone, __ISDNPhone_Event
+    public partial class ISDNPhoneClass : _ISDNPhone, ISDNPhone, __ISDNPhone_Event
     {
         /// <summary>
         /// Each DispId must match the control's type library. Changing or reusing a value
