@@ -19,12 +19,16 @@ Public Class OL
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function GetOrCreateOutlookInstance() As Object
+        Try
         Dim outlookType As Type = Type.GetTypeFromProgID("Outlook.Application")
         Try
             Return Marshal.GetActiveObject("Outlook.Application")
         Catch ex As Exception
 
             Return Activator.CreateInstance(outlookType)
+        End Try
+        Catch ' no COM (e.g. Mono): the class registered for the ProgId
+            Return CreateObject("Outlook.Application")
         End Try
     End Function
 End Class
