@@ -17,9 +17,10 @@ Public Class CRMV6
     Public Property UserID As String
     ''' <summary>
     ''' This is Nothing until ConnectToCrmWebSerivce runs. Each method checks it and raises
-    ''' AuthentificationError instead of calling the server.
+    ''' AuthentificationError instead of calling the server. ServerConnection hands back either the SDK's
+    ''' OrganizationServiceProxy or its stand-in's organization service, so the field takes the interface.
     ''' </summary>
-    Private CRMService As Client.OrganizationServiceProxy
+    Private CRMService As IOrganizationService
 
     ' Microsoft SDK
     Friend Function ConnectToCrmWebSerivce(server As String, _
@@ -36,7 +37,9 @@ Public Class CRMV6
             CRMService = ServerConnection.GetOrganizationProxy(serverConfig)
             ' Proxy types make RetrieveMultiple return Account, Contact and PhoneCall instances.
             ' The typed For Each loops and the DirectCast in SetPhoneCallContact rely on that.
-            CRMService.EnableProxyTypes()
+            ' (The stand-in's service always hands back the early-bound classes.)
+            Dim proxy = TryCast(CRMService, Client.OrganizationServiceProxy)
+            If proxy IsNot Nothing Then proxy.EnableProxyTypes()
             ' This is the first request sent with the proxy. If it fails, the function returns
             ' False and UserID keeps its previous value.
             Dim resp = CRMService.Execute(New WhoAmIRequest)

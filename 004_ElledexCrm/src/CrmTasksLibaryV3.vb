@@ -68,7 +68,7 @@ Friend Class CrmTasksLibaryV3
         m_Server = server
         m_User = user
         m_Pass = pass
-        domain = domain
+        m_Domain = domain
 
         If alternateMethod Then
             CreateService3ObjSolriria()
@@ -107,6 +107,8 @@ Friend Class CrmTasksLibaryV3
                 ' The user id ends the loop. CreatePhoneCall also uses it as the system user
                 ' party.
                 m_Userid = resp.UserId.ToString
+                ' A later pass that succeeds clears the error of a failed first pass.
+                errorAuthenthification = False
             Catch ex As Exception
                 errorAuthenthification = True
                 'Wenn Credentials nicht funktionieren 
