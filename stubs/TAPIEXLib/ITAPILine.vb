@@ -1,3 +1,5 @@
+' Stand-in for the TAPI ActiveX control's interop library (TAPIEXLib): the call-state and origin
+' enums, the line interface and the call-state event's delegate, as the program declared them.
 Option Strict On
 Option Explicit On
 
