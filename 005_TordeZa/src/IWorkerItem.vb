@@ -48,7 +48,7 @@ Public Interface IWorkerItem
         Public ReadOnly Property DisplayNumber As String
             Get
                 ' PhoneNumberTAPI must not be Nothing here, or Replace throws.
-                Return PhoneNumberTAPI.Replace("00" & AppConfigValues.VorwahlLand, "0")
+                Return PhoneNumberTAPI.Replace("00" & Config.AppConfigValues.VorwahlLand, "0")
             End Get
         End Property
 

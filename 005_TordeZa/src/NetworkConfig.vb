@@ -467,7 +467,7 @@ Public Class NetworkConfig
                 Else
                     Dim NetworkConfigOLDFilePath = String.Format("{0}\{1}", New FileInfo(networkConfigFilePath).DirectoryName, NetworkConfigOLDFileName)
                     If File.Exists(NetworkConfigOLDFileName) Then
-                        For Each config In File.ReadAllLines(NetworkConfigOLDFilePath)
+                        For Each config As String In File.ReadAllLines(NetworkConfigOLDFilePath)
                             count = count + 1
                         Next
                     End If

@@ -222,8 +222,8 @@ Partial Friend Class OLNew
                     End If
 
                     ' Nummern bereinigen
-                    businessNumber = OLNewHelper.GetPureNumber(businessNumber)
-                    mobileNumber = OLNewHelper.GetPureNumber(mobileNumber)
+                    businessNumber = NumberHelper.GetPureNumber(businessNumber)
+                    mobileNumber = NumberHelper.GetPureNumber(mobileNumber)
 
                     'Kompletten DatasetRow abfüllen
                     Dim drReplace As DataRow = tbl.NewRow()
@@ -458,7 +458,7 @@ Partial Friend Class OLNew
                                     ' normalized form from GetPureNumber, the same form used for
                                     ' the address-list rows.
                                     If fieldName.EndsWith("Number") Then
-                                        tableContactitem(fieldName) = OLNewHelper.GetPureNumber(value)
+                                        tableContactitem(fieldName) = NumberHelper.GetPureNumber(value)
                                     Else
                                         tableContactitem(fieldName) = value
                                     End If

@@ -170,7 +170,7 @@ Public Class Worker
                 End Try
                 NumberHelper.SaveContactsDataTable(results)
                 RaiseEvent IndexingCompleteEvent(Crm, New IndexingCompleteEventArgs(results.Rows.Count))
-                RaiseEvent NewConnectStatus(CrmTasks.Serverstatus.Verbunden.ToString())
+                RaiseEvent NewConnectStatus(CrmTasks.Serverstatus.Connected.ToString())
             Catch ex As Exception
                 Logging.AddError("CrmWorker", ex, MsgBoxStyle.Critical, Nothing)
             End Try
@@ -182,7 +182,7 @@ Public Class Worker
         ''' </summary>
         Private Shared Sub _crm_AuthentificationError() Handles _crm.AuthentificationError
             My.Resources.LanguageStrings.CrmWorker_SeverUnavalible.ShowMsgBox()
-            RaiseEvent NewConnectStatus(CrmTasks.Serverstatus.Fehler.ToString())
+            RaiseEvent NewConnectStatus(CrmTasks.Serverstatus.AuthentificationError.ToString())
             RaiseEvent IndexingCompleteEvent(Crm, New EventArgs())
         End Sub
 
@@ -191,7 +191,7 @@ Public Class Worker
         ''' crm_AllContactsComplete.
         ''' </summary>
         Private Shared Sub crm_Verbunden() Handles _crm.Connected
-            RaiseEvent NewConnectStatus(CrmTasks.Serverstatus.Verbunden.ToString())
+            RaiseEvent NewConnectStatus(CrmTasks.Serverstatus.Connected.ToString())
             Crm.GetAllContacts()
         End Sub
 
@@ -349,7 +349,7 @@ Public Class Worker
                     ItemSettings.Contact = New ContactItem With {.TelephoneNumber = My.Resources.LanguageStrings.Global_UnknownNumber}
                 End If
 
-                CrmOption(info.Search, info.Connected)
+                WorkOptions(info.Search, info.Connected)
 
             Catch ex As Exception
                 Logging.AddError(Me, ex)

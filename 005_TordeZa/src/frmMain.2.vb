@@ -39,12 +39,12 @@ Partial Public Class frmMain
     ''' <summary>
     ''' 60000 ms is one minute.
     ''' </summary>
-    Private Property retryTAPITimer As New System.Windows.Forms.Timer With {
+    Private WithEvents retryTAPITimer As New System.Windows.Forms.Timer With {
         .Interval = 60000}
     ''' <summary>
     ''' 3600000 ms is one hour.
     ''' </summary>
-    Private Property restartTAPITimer As New System.Windows.Forms.Timer With {
+    Private WithEvents restartTAPITimer As New System.Windows.Forms.Timer With {
         .Interval = 3600000}
 
     Private WithEvents OlConnector As New OLNew
@@ -100,11 +100,11 @@ Partial Public Class frmMain
 
     Public WithEvents worker As New Worker
 
-    Private Property frmSuche As New frmSearch
+    Private WithEvents frmSuche As New frmSearch
 
     ''' <summary>
     ''' 360000 ms is six minutes.
     ''' </summary>
-    Private Property updatetimer As New System.Windows.Forms.Timer With {
+    Private WithEvents updatetimer As New System.Windows.Forms.Timer With {
         .Interval = 360000}
 End Class

@@ -24,7 +24,6 @@ Partial Class frmMain
     Private WithEvents fritzbox As TK.FritzBox
     Private WithEvents openscape As TK.OpenScape
     Private WithEvents frmAnruf As frmCall
-    Private WithEvents updatetimer As System.Windows.Forms.Timer
 #Region "Initalisieren"
 
     ''' <summary>
@@ -34,9 +33,11 @@ Partial Class frmMain
     ''' </summary>
     Private Sub Start(Optional ByVal reload As Boolean = False, Optional ShowFreeware As Boolean = False)
         Try
+            If Not reload Then
             AddHandler SystemEvents.PowerModeChanged, AddressOf SystemEvents_PowerModeChanged
             AddHandler NumberHelper.NewContactList, AddressOf NewContactListAdded
             AddHandler Application.ApplicationExit, AddressOf ApplicationExit
+            End If
             AddLog("Initalisiere TordeZa (1) ...", True)
             NetworkConfigIsActive = NetworkConfig.CheckNetworkConfig()
             If NetworkConfigIsActive Then
@@ -145,7 +146,7 @@ Partial Class frmMain
                 If Not (UserCount = -1 OrElse UserCount <= Config.User) OrElse (Config.User = 0 AndAlso NetworkConfigIsActive) Then
                     If Config.FolderConfig.Count < 1 OrElse Config.AppConfigValues.IsJournalfolderNull Then
                         If NetworkConfigIsActive Then
-                            ShowMsgBox(Me, "Entfernen Sie den Regeintrag zur Netzwerkkonfiguration und starten TordeZa um die Lizenzdaten zuzweisen und die Konfiguration vorzunehmen. Nach Abschluss der Konfiguration fügen Sie den Regschlüssel erneut hinzu und starten ggf. auch den Nertzwerkkonfigurator.")
+                            Extensions.ShowMsgBox(Me, "Entfernen Sie den Regeintrag zur Netzwerkkonfiguration und starten TordeZa um die Lizenzdaten zuzweisen und die Konfiguration vorzunehmen. Nach Abschluss der Konfiguration fügen Sie den Regschlüssel erneut hinzu und starten ggf. auch den Nertzwerkkonfigurator.")
                             If File.Exists(NetworkConfig.NetworkConfigFilePath) Then File.Delete(NetworkConfig.NetworkConfigFilePath)
                         End If
                     Else
@@ -385,7 +386,7 @@ Partial Class frmMain
     ''' </summary>
     Public Sub ApplicationExit(Optional ByVal NoAsking As Boolean = False)
         Try
-            If NoAsking OrElse ShowMsgBox(Me, "TordeZa wirklick beenden? Es werden dann keine Anrufe mehr angezeigt und ggf. geloggt", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
+            If NoAsking OrElse Extensions.ShowMsgBox(Me, "TordeZa wirklick beenden? Es werden dann keine Anrufe mehr angezeigt und ggf. geloggt", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
                 AddLog("Beende TordeZa ...", True)
                 RemoveHotKey()
                 ShutDownTAPI()
@@ -526,7 +527,7 @@ Partial Class frmMain
             ' than InternalNumberLength is refused unless InterneRufnummer is set. With a length
             ' of 5, "1234" needs InterneRufnummer.
             If Len(temp) = 0 Or Len(temp) < Config.AppConfigValues.InternalNumberLength And Not Config.AppConfigValues.InterneRufnummer Then
-                ShowMsgBox(Me, LanguageStrings.FrmMain_NumberCountMin5)
+                Extensions.ShowMsgBox(Me, LanguageStrings.FrmMain_NumberCountMin5)
                 Exit Sub
             End If
 
@@ -536,7 +537,7 @@ Partial Class frmMain
             ' setting a repeat after 4 s is refused.
             If lastsimulatedCall.Number = temp AndAlso (temptime.TotalSeconds < Config.AppConfigValues.TimeBetweenSameNumberCallsInS) Then
                 Logging.AddLog(String.Format("SimulateCall - {0}", String.Format(LanguageStrings.SkipSignalizingNumber, temp)), False)
-                ShowMsgBox(Me, String.Format(LanguageStrings.FrmMain_SignalizingNumberMaxAllxS, Config.AppConfigValues.TimeBetweenSameNumberCallsInS))
+                Extensions.ShowMsgBox(Me, String.Format(LanguageStrings.FrmMain_SignalizingNumberMaxAllxS, Config.AppConfigValues.TimeBetweenSameNumberCallsInS))
                 Exit Sub
             End If
             ' Simulated as an incoming, connected call.

@@ -22,8 +22,6 @@ Partial Public Class frmMain
     ''' These are Windows Forms timers, so their Tick handlers run on the UI thread and fire only
     ''' while the message loop runs. A handler that blocks holds up every other event on this form.
     ''' </summary>
-    Friend WithEvents retryTAPITimer As System.Windows.Forms.Timer
-    Friend WithEvents restartTAPITimer As System.Windows.Forms.Timer
 
     ''' <summary>
     ''' Both fields are Shared and Nothing until set. lastnumber is typed As Object, so it can hold
@@ -135,7 +133,7 @@ Partial Public Class frmMain
     ''' RaiseEvent does nothing when no handler is attached, so raising this event never fails for
     ''' lack of listeners.
     ''' </summary>
-    Public Event NewContactList As NewContactListEventHandler
+    Public Event NewContactList As NumberHelper.NewContactListEventHandler
 
     ''' <summary>
     ''' These are the WPF dialogs from Microsoft.Win32, not the Windows Forms ones. ShowDialog
@@ -154,6 +152,5 @@ Partial Public Class frmMain
     ''' This field starts as Keys.None, value 0, until a key is stored in it.
     ''' </summary>
     Private tmpKeyCode As System.Windows.Forms.Keys
-    Friend WithEvents frmSuche As frmSearch
 
 End Class

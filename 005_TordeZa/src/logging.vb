@@ -70,7 +70,7 @@ Public Module Logging
     Sub AddError(sender As Object, exception As Exception)
         AddError(sender, exception, MsgBoxStyle.Information)
     End Sub
-    Sub AddError(sender As Object, ByVal newException As Exception, messageboxstyle As MsgBoxStyle, Optional additionalTextForUserMSGOrLogging As String = Nothing)
+    Sub AddError(sender As Object, ByVal newException As Exception, Optional messageboxstyle As MsgBoxStyle = MsgBoxStyle.Information, Optional additionalTextForUserMSGOrLogging As String = Nothing)
         ' Replaced so later reads of Message and StackTrace do not need a null check.
         If newException Is Nothing Then
             newException = New Exception

@@ -91,10 +91,9 @@ Namespace PGK.Extensions
     Public Module XmlExtensions
     End Module
 
-End Namespace
 
-Namespace PGK.Extensions.Windows.Forms
-
+    ' The control extensions stand in the root namespace: a namespace PGK.Extensions.Windows would
+    ' shadow System.Windows in each file that imports PGK.Extensions (Windows.Forms.DialogResult).
     Public Module ControlExtensions
 
         ''' <summary>Runs the action on the control's UI thread, waiting for it where a call crosses threads.</summary>

@@ -11,7 +11,11 @@ Namespace My
             '**************************************************************************
             '** Steuert den Start und die Konfigurationen
             '**************************************************************************
-            LoadLibrary("riched20")
+            Try
+                LoadLibrary("riched20")
+            Catch ex As DllNotFoundException
+                ' No kernel32 here (Mono outside Windows): the controls go without it.
+            End Try
             Try
                 '* Debug-Modus über Datei aktivieren
                 Dim path As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Pelnenix Software\TordeZa\Debug")

@@ -42,6 +42,78 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("7000")>  _
+        Public Property AlertAutoFormDelay() As Integer
+            Get
+                Return CType(Me("AlertAutoFormDelay"),Integer)
+            End Get
+            Set
+                Me("AlertAutoFormDelay") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Moderate")>  _
+        Public Property AlertDisplaySpeed() As Global.DevExpress.XtraBars.Alerter.AlertFormDisplaySpeed
+            Get
+                Return CType(Me("AlertDisplaySpeed"),Global.DevExpress.XtraBars.Alerter.AlertFormDisplaySpeed)
+            End Get
+            Set
+                Me("AlertDisplaySpeed") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("BottomRight")>  _
+        Public Property AlertLocation() As Global.DevExpress.XtraBars.Alerter.AlertFormLocation
+            Get
+                Return CType(Me("AlertLocation"),Global.DevExpress.XtraBars.Alerter.AlertFormLocation)
+            End Get
+            Set
+                Me("AlertLocation") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("100, 100")>  _
+        Public Property frmLastCallsLocation() As Global.System.Drawing.Point
+            Get
+                Return CType(Me("frmLastCallsLocation"),Global.System.Drawing.Point)
+            End Get
+            Set
+                Me("frmLastCallsLocation") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("941, 503")>  _
+        Public Property frmLastCallsSize() As Global.System.Drawing.Size
+            Get
+                Return CType(Me("frmLastCallsSize"),Global.System.Drawing.Size)
+            End Get
+            Set
+                Me("frmLastCallsSize") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("100, 100")>  _
+        Public Property frmRedirectLocation() As Global.System.Drawing.Point
+            Get
+                Return CType(Me("frmRedirectLocation"),Global.System.Drawing.Point)
+            End Get
+            Set
+                Me("frmRedirectLocation") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
