@@ -200,4 +200,68 @@ Partial Class frmMain
     End Sub
 #End Region
 
+#Region "Call states of the FRITZ!Box and OpenScape lines"
+    ''' <summary>The work item of each call on the line, by the line's call id.</summary>
+    Private ReadOnly lineCalls As New Dictionary(Of String, IWorkerItem)
+
+    ''' <summary>
+    ''' A new call (ringing or dialling) is signalled through FindNumber; on connect its work item
+    ''' does the settings' connected work (journal, task, mail) and times the call; on disconnect
+    ''' the journal gets its duration and the last calls are saved.
+    ''' </summary>
+    Private Sub Line_NewCallState(cs As TK.CallState) Handles fritzbox.NewCallState, openscape.NewCallState
+        Try
+            Dim key = If(cs.CallIDStr.IsNotEmptyOrWhiteSpace, cs.CallIDStr, cs.CallID.ToString())
+            Dim item As IWorkerItem = Nothing
+            lineCalls.TryGetValue(key, item)
+            Select Case cs.State
+                Case TK.CallState.States.Ringing, TK.CallState.States.Dialing
+                    If item IsNot Nothing Then Return
+                    item = FindNumber(New CallInfo With {.Number = cs.Number, .Msn = cs.MSN, .CallID = cs.CallID, .Out = cs.Outgoing, .calltime = Date.Now})
+                    If item IsNot Nothing Then lineCalls(key) = item
+                Case TK.CallState.States.Connected
+                    If item Is Nothing Then Return
+                    Dim info = LastCalls.FirstOrDefault(Function(c) c.IntCallID = item.ItemSettings.IntCallID)
+                    If info IsNot Nothing Then info.Connected = True
+                    item.WorkOptions(False, True)
+                    item.StartJournal()
+                Case TK.CallState.States.Disconnected
+                    If item Is Nothing Then Return
+                    lineCalls.Remove(key)
+                    item.StopJournal()
+                    SaveLastCalls()
+                    If Config.AppConfigValues.DialinghelpCloseWhenCallFinished Then frmAnruf?.Hide()
+            End Select
+        Catch ex As Exception
+            Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
+        End Try
+    End Sub
+#End Region
+
+#Region "Call popup"
+    ''' <summary>The popup's buttons work on the call it shows.</summary>
+    Private Sub AlertControl1_ButtonClick(sender As Object, e As AlertButtonClickEventArgs) Handles AlertControl1.ButtonClick
+        Dim item = TryCast(e.Info.Tag, IWorkerItem)
+        If item Is Nothing Then Return
+        Select Case e.Button.Name
+            Case "alertButtonContact"
+                item.OpenContact()
+            Case "alertButtonJournal"
+                item.OpenJournal(True)
+            Case "alertButtonCall"
+                Helper.MakeCall(item.ItemSettings.PhoneNumber)
+            Case "alertButtonCallDrop"
+                DropCall()
+            Case "alertButtonEmail"
+                item.OpenEmail()
+            Case "alertButtonTask"
+                item.OpenTask()
+            Case "alertButtonOITask"
+                item.OpenOITask()
+            Case "alertButtonRedirect"
+                RedirectToolStripMenuItem.PerformClick()
+        End Select
+    End Sub
+#End Region
+
 End Class
