@@ -98,10 +98,6 @@ Namespace DevExpress.XtraBars.Alerter
         ''' <summary>ImageList or ImageCollection the buttons' ImageIndex refers to.</summary>
         Public Property Images As Object
 
-        Public Sub Show(owner As Form, caption As String, text As String)
-            Show(owner, New AlertInfo(caption, text))
-        End Sub
-
         ''' <summary>Opens a popup; called off the UI thread it moves there through the owner.</summary>
         Public Sub Show(owner As Form, info As AlertInfo)
             If owner IsNot Nothing AndAlso owner.IsHandleCreated AndAlso owner.InvokeRequired Then

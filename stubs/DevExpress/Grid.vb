@@ -82,6 +82,7 @@ Namespace DevExpress.XtraGrid
             AddHandler Grid.KeyUp, Sub(s, e) TryCast(_mainView, GridView)?.RaiseKeyUp(e)
             AddHandler Grid.ColumnWidthChanged, Sub(s, e) TryCast(_mainView, GridView)?.ColumnMoved(e.Column)
             AddHandler Grid.ColumnDisplayIndexChanged, Sub(s, e) TryCast(_mainView, GridView)?.ColumnMoved(e.Column)
+            AddHandler Grid.Sorted, Sub(s, e) TryCast(_mainView, GridView)?.UserSorted()
             AddHandler Grid.CellFormatting, AddressOf FormatCell
             AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
             Controls.Add(Grid)
@@ -218,6 +219,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Public Class GridView
         Inherits BaseView
         Private _grid As GridControl, _init As Integer, _building As Boolean, _filtered, _sorted As Boolean
+        ''' <summary>Sort chosen by a header click or a restored layout; it replaces SortInfo.</summary>
+        Private _userSort As String
 
         Public Event KeyUp As KeyEventHandler
 
@@ -275,6 +278,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
             If Not _building AndAlso col IsNot Nothing Then col.SetLayout(col.Visible, dc.DisplayIndex, dc.Width)
         End Sub
 
+        Friend Sub UserSorted()
+            Dim dc = Grid.SortedColumn
+            If _building OrElse dc Is Nothing Then Return
+            _userSort = dc.DataPropertyName & If(Grid.SortOrder = SortOrder.Descending, " DESC", " ASC")
+        End Sub
+
+        Private Function CurrentSort() As String
+            If _userSort IsNot Nothing Then Return _userSort
+            Return String.Join(", ", SortInfo.Select(Function(s) s.Column.FieldName & If(s.SortOrder = Data.ColumnSortOrder.Descending, " DESC", " ASC")))
+        End Function
+
         ''' <summary>Makes the DataGridView columns from the visible GridColumns and applies sort and filter.</summary>
         Friend Sub Rebuild()
             If _grid Is Nothing OrElse _init > 0 OrElse _grid.Initializing OrElse _building Then Return
@@ -308,11 +322,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Try
         End Sub
 
-        ''' <summary>Sorts by SortInfo and filters by the column filters (DataView syntax).</summary>
+        ''' <summary>Sorts (user sort, else SortInfo) and filters by the column filters (DataView syntax).</summary>
         Friend Sub ApplySortAndFilter()
             Dim bs = _grid?.Source
             If bs Is Nothing Then Return
-            Dim sort = String.Join(", ", SortInfo.Select(Function(s) s.Column.FieldName & If(s.SortOrder = Data.ColumnSortOrder.Descending, " DESC", " ASC")))
+            Dim sort = CurrentSort()
             Dim filter = String.Join(" AND ", Columns.Where(Function(c) c.FilterInfo IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(c.FilterInfo.FilterString)).
                                                          Select(Function(c) "(" & c.FilterInfo.FilterString & ")"))
             Try
@@ -370,9 +384,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Grid?.Refresh()
         End Sub
 
-        ''' <summary>Writes the columns (visibility, order, width) and the current sort to an XML file.</summary>
+        ''' <summary>Writes the columns (visibility, order, width) and the sort to an XML file.</summary>
         Public Sub SaveLayoutToXml(path As String)
-            Dim doc = <GridLayout Sort=<%= If(_grid?.Source?.Sort, "") %>>
+            Dim doc = <GridLayout Sort=<%= CurrentSort() %>>
                           <%= From c In Columns Select <Column Name=<%= If(c.Name, "") %> FieldName=<%= c.FieldName %>
                                                               Visible=<%= c.Visible %> VisibleIndex=<%= c.VisibleIndex %> Width=<%= c.Width %>/> %>
                       </GridLayout>
@@ -386,14 +400,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 Dim col = Columns.FirstOrDefault(Function(c) If(c.Name, "") = e.@Name AndAlso c.FieldName = e.@FieldName)
                 col?.SetLayout(CBool(e.@Visible), CInt(e.@VisibleIndex), CInt(e.@Width))
             Next
+            If Not String.IsNullOrEmpty(doc.@Sort) Then _userSort = doc.@Sort
             Rebuild()
-            Dim sort = doc.@Sort
-            If Not String.IsNullOrEmpty(sort) AndAlso _grid?.Source IsNot Nothing Then
-                Try
-                    _grid.Source.Sort = sort
-                Catch ex As Exception
-                End Try
-            End If
         End Sub
     End Class
 
