@@ -1,0 +1,67 @@
+Imports TordeZa
+
+''' <summary>
+''' 005's start rules: the configuration round trip, the licence that no code passes, the trial
+''' days, and the start of an unlicensed TordeZa, which keeps at most one contact folder.
+''' Paths lie under XDG_DATA_HOME, which the test command points at a fresh folder.
+''' </summary>
+<Collection("TordeZa")>
+Public Class StartTests
+
+    <Fact>
+    Public Sub Config_RoundTrip_KeepsSettingsAndFolders()
+        Dim dir = Path.Combine(Path.GetTempPath(), "cfg-" & Guid.NewGuid().ToString("N"))
+        Dim cfg As New dsConfig
+        cfg.LoadConfig(dir)
+        cfg.AppConfigValues.TAPILine = "TAPI-Line"
+        cfg.AppConfigValues.InternalNumberLength = 3
+        cfg.AppConfigValues.CompanySearch = False
+        cfg.FolderConfig.AddFolderConfigRow("\\Mailbox\Kontakte", "E1", "S1", "Outlook", Date.Today)
+        cfg.SaveConfig(dir)
+
+        Dim back As New dsConfig
+        back.LoadConfig(dir)
+        Assert.Equal("TAPI-Line", back.AppConfigValues.TAPILine)
+        Assert.Equal(3, back.AppConfigValues.InternalNumberLength)
+        Assert.False(back.AppConfigValues.CompanySearch)
+        Assert.Equal("E1", back.FolderConfig.Single().EntryID)
+    End Sub
+
+    <Fact>
+    Public Sub Licence_NoCodeIsAccepted_TrialCountsDownFromFirstStart()
+        Dim cfg As New dsConfig
+        cfg.LoadConfig(Path.Combine(Path.GetTempPath(), "cfg-" & Guid.NewGuid().ToString("N")))
+        cfg.LoadConfig("Muster GmbH", "ABCD-EFGH-IJKL-MNOP")
+        Assert.Equal(0, cfg.User)
+
+        cfg.AppConfigValues.FirstStartDate = Date.Today
+        Assert.Equal(dsConfig.TrialDays, cfg.TestDate)
+        cfg.AppConfigValues.FirstStartDate = Date.Today.AddDays(-dsConfig.TrialDays)
+        Assert.Equal(0, cfg.TestDate)
+        cfg.AppConfigValues.FirstStartDate = Date.Today.AddDays(-dsConfig.TrialDays - 1)
+        Assert.True(cfg.TestDate < 0)
+        ' A first start in the future does not lengthen the trial.
+        cfg.AppConfigValues.FirstStartDate = Date.Today.AddDays(10)
+        Assert.Equal(dsConfig.TrialDays, cfg.TestDate)
+    End Sub
+
+    <Fact>
+    Public Sub Start_Unlicensed_DropsSeveralContactFoldersAndKeepsLicenceFlagOff()
+        Dim seed As New dsConfig
+        seed.LoadConfig()
+        seed.AppConfigValues.LizenzName = "Muster GmbH"
+        seed.AppConfigValues.LizenzCodeV6 = "ABCD-EFGH-IJKL-MNOP"
+        seed.FolderConfig.AddFolderConfigRow("\\Mailbox\Kontakte", "E1", "S1", "Outlook", Date.Today)
+        seed.FolderConfig.AddFolderConfigRow("\\Mailbox\Kunden", "E2", "S1", "Outlook", Date.Today)
+        seed.SaveConfig()
+
+        Using frm As New frmMain()
+            Assert.False(Common.flagLic)
+            Assert.Equal(0, frm.Config.FolderConfig.Count)
+        End Using
+        Dim saved As New dsConfig
+        saved.LoadConfig()
+        Assert.Equal(0, saved.FolderConfig.Count)
+    End Sub
+
+End Class
