@@ -220,21 +220,32 @@ Partial Class frmMain
                     item = FindNumber(New CallInfo With {.Number = cs.Number, .Msn = cs.MSN, .CallID = cs.CallID, .Out = cs.Outgoing, .calltime = Date.Now})
                     If item IsNot Nothing Then lineCalls(key) = item
                 Case TK.CallState.States.Connected
-                    If item Is Nothing Then Return
-                    Dim info = LastCalls.FirstOrDefault(Function(c) c.IntCallID = item.ItemSettings.IntCallID)
-                    If info IsNot Nothing Then info.Connected = True
-                    item.WorkOptions(False, True)
-                    item.StartJournal()
+                    If item IsNot Nothing Then CallConnected(item)
                 Case TK.CallState.States.Disconnected
                     If item Is Nothing Then Return
                     lineCalls.Remove(key)
-                    item.StopJournal()
-                    SaveLastCalls()
-                    If Config.AppConfigValues.DialinghelpCloseWhenCallFinished Then frmAnruf?.Hide()
+                    CallEnded(item)
             End Select
         Catch ex As Exception
             Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
         End Try
+    End Sub
+
+    ''' <summary>The call was answered: its work item does the settings' connected work and times the call.</summary>
+    Private Sub CallConnected(item As IWorkerItem)
+        Dim info = LastCalls.FirstOrDefault(Function(c) c.IntCallID = item.ItemSettings.IntCallID)
+        If info IsNot Nothing Then info.Connected = True
+        item.WorkOptions(False, True)
+        item.StartJournal()
+    End Sub
+
+    ''' <summary>The call ended: the journal gets its duration, the last calls are saved.</summary>
+    Private Sub CallEnded(item As IWorkerItem)
+        item.StopJournal()
+        SaveLastCalls()
+        If Config.AppConfigValues.DialinghelpCloseWhenCallFinished Then frmAnruf?.Hide()
+        Dim info = LastCalls.FirstOrDefault(Function(c) c.IntCallID = item.ItemSettings.IntCallID)
+        If showDurationAfterCall AndAlso info IsNot Nothing Then AlertControl1.Show(Me, New AlertInfo(LanguageStrings.Duration, String.Format("{0}{1}{2:hh\:mm\:ss}", info.MonitorTxt, vbNewLine, info.Duration)) With {.Tag = item})
     End Sub
 #End Region
 
