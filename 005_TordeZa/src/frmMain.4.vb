@@ -368,6 +368,7 @@ Partial Class frmMain
         ' a caught exception.
         Common.Config = Config
         Extensions.LoadFromFile(LastCalls, FilePathLastCallsLocal)
+        NumberHelper.ReadContactsDataTable()
         ' Setting Capacity below Count throws, so the stored list must hold at most 100 calls.
         LastCalls.Capacity = 100
         If LastCalls.Count > 0 Then
@@ -514,7 +515,7 @@ Partial Class frmMain
 #End Region
 #Region "Simulieren eines Anrufes"
     ' momentan ohne CallID
-    Private Shared lastsimulatedCall As CallInfo
+    Private Shared lastsimulatedCall As New CallInfo
     Private Sub SimulateCall(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             ' Reloads the config and restarts TAPI before each simulated call so current settings
