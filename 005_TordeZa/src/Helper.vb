@@ -19,7 +19,8 @@ Public Module Helper
 
     ''' <summary>The journal entry of one call, before and while Outlook holds it.</summary>
     Public Class JournalItem
-        Public Property JournalID As String
+        ''' <summary>TordeZa's own id of the entry (as IWorkerItem.Settings.IntCallID), mapped to Outlook's EntryID by OLNewHelper.</summary>
+        Public Property JournalID As String = DateTime.Now.Ticks.ToString()
         Public Property EntryID As String
         Public Property Subject As String
         Public Property Start As Date
@@ -120,5 +121,12 @@ Public Module Helper
         Dim value = GetRegValue("UpdateInterval")
         Return If(IsNumeric(value), CType(CInt(value), Updateinterval), Updateinterval.Wöchentlich)
     End Function
+
+    ''' <summary>Notes the time of this update check; the update timer counts the interval from it.</summary>
+    Public Sub SetLastUpdateCheck()
+        Using key = Registry.CurrentUser.CreateSubKey(RegKeyPath)
+            key.SetValue("LastUpdateCheck", Date.Now.ToString("s"))
+        End Using
+    End Sub
 
 End Module

@@ -56,6 +56,8 @@ Partial Class frmMain
         End Select
         If opened Then
             retryTAPITimer.Stop()
+            tapiOpenHours = 0
+            If currLine IsNot Nothing Then restartTAPITimer.Start()
         Else
             Logging.AddLog(String.Format("Leitung '{0}' konnte nicht geöffnet werden.", lineName), False)
             retryTAPITimer.Start()
@@ -70,6 +72,7 @@ Partial Class frmMain
     ''' <summary>Closes the line and ends the TAPI control.</summary>
     Private Sub TAPI_Shutdown()
         retryTAPITimer.Stop()
+        restartTAPITimer.Stop()
         currLine?.Close()
         currLine = Nothing
         fritzbox?.Disconnect()
@@ -272,6 +275,68 @@ Partial Class frmMain
             Case "alertButtonRedirect"
                 RedirectToolStripMenuItem.PerformClick()
         End Select
+    End Sub
+#End Region
+
+#Region "Call states of the TAPI line and the ISDN card"
+    ''' <summary>
+    ''' The TAPI control reports every state of the calls on the open line: an offered (incoming)
+    ''' or dialled (outgoing) call is signalled once, then connected and ended as on the other lines.
+    ''' </summary>
+    Private Sub TAPI_OnCallStateChange(m_Call As TAPIEXLib.ITAPICall, NewState As TAPIEXLib.TAPI_CALLSTATE) Handles TAPI.OnCallStateChange
+        Try
+            Dim key = "TAPI" & m_Call.CallID
+            Dim item As IWorkerItem = Nothing
+            lineCalls.TryGetValue(key, item)
+            Select Case NewState
+                Case TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_OFFERING, TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_DIALING, TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_PROCEEDING, TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_RINGBACK
+                    If item IsNot Nothing Then Return
+                    Dim out = NewState <> TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_OFFERING
+                    item = FindNumber(New CallInfo With {.Number = If(out, m_Call.CalledID, m_Call.CallerID), .Msn = If(out, m_Call.CallerID, m_Call.CalledID), .CallID = m_Call.CallID, .Out = out,
+                                                          .Intern = (m_Call.Origin And TAPIEXLib.LINECALLORIGIN.CALLORIGIN_INTERNAL) <> 0, .calltime = Date.Now})
+                    If item IsNot Nothing Then lineCalls(key) = item
+                Case TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_CONNECTED
+                    If item IsNot Nothing Then CallConnected(item)
+                Case TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_DISCONNECTED, TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_IDLE
+                    If item Is Nothing Then Return
+                    lineCalls.Remove(key)
+                    CallEnded(item)
+            End Select
+        Catch ex As Exception
+            Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
+        End Try
+    End Sub
+
+    ''' <summary>Hours the TAPI line has been open, for the setting TAPIReconnectTimeHours.</summary>
+    Private tapiOpenHours As Integer
+
+    ''' <summary>Restarts TAPI every TAPIReconnectTimeHours hours (0: never).</summary>
+    Private Sub restartTAPITimer_Tick(sender As Object, e As EventArgs) Handles restartTAPITimer.Tick
+        tapiOpenHours += 1
+        If Config.AppConfigValues.TAPIReconnectTimeHours > 0 AndAlso tapiOpenHours >= Config.AppConfigValues.TAPIReconnectTimeHours Then
+            tapiOpenHours = 0
+            Logging.AddLog("TAPI wird neu gestartet.", True)
+            ReloadConfig()
+        End If
+    End Sub
+
+    ''' <summary>A call on the ISDN card for one of the MSNs of the settings (or any, where none is set).</summary>
+    Private Sub AxISDNPhone1_IncomingCall(sender As Object, e As AxISDNPhoneCtlProject.__ISDNPhone_IncomingCallEvent) Handles AxISDNPhone1.IncomingCall
+        If Config.MSNConfig.Count > 0 AndAlso Not Config.MSNConfig.Any(Function(m) m.MSN = e.calledNumber) Then Return
+        Dim item = FindNumber(New CallInfo With {.Number = e.callingNumber, .Msn = e.calledNumber, .calltime = Date.Now})
+        If item IsNot Nothing Then lineCalls("CAPI") = item
+    End Sub
+
+    Private Sub AxISDNPhone1_Connected(sender As Object, e As AxISDNPhoneCtlProject.__ISDNPhone_ConnectedEvent) Handles AxISDNPhone1.Connected
+        Dim item As IWorkerItem = Nothing
+        If lineCalls.TryGetValue("CAPI", item) Then CallConnected(item)
+    End Sub
+
+    Private Sub AxISDNPhone1_Disconnected(sender As Object, e As AxISDNPhoneCtlProject.__ISDNPhone_DisconnectedEvent) Handles AxISDNPhone1.Disconnected
+        Dim item As IWorkerItem = Nothing
+        If Not lineCalls.TryGetValue("CAPI", item) Then Return
+        lineCalls.Remove("CAPI")
+        CallEnded(item)
     End Sub
 #End Region
 
