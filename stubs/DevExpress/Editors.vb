@@ -534,6 +534,8 @@ Namespace DevExpress.XtraTab
             End Get
             Set(value As XtraTabPage)
                 SelectedTab = value
+                ' A page taken out and put back is hidden until it is selected anew.
+                value?.Show()
             End Set
         End Property
     End Class
