@@ -65,3 +65,28 @@ Public Class StartTests
     End Sub
 
 End Class
+
+''' <summary>005's settings window: the handlers that hold a rule.</summary>
+<Collection("TordeZa")>
+Public Class SettingsTests
+
+    <Fact>
+    Public Sub RemoveAllFolders_ClearsFoldersAndTheContactIndex()
+        Dim seed As New dsConfig
+        seed.LoadConfig()
+        seed.FolderConfig.Clear()
+        seed.FolderConfig.AddFolderConfigRow("\\Mailbox\Kontakte", "E1", "S1", "Outlook", Date.Today)
+        seed.SaveConfig()
+        File.WriteAllText(Common.FilePathContactsXMLLocal, "<NewDataSet/>")
+
+        Using frm As New frmMain()
+            frm.ToolStripMenuItemRemoveAllFolders.PerformClick()
+        End Using
+
+        Dim saved As New dsConfig
+        saved.LoadConfig()
+        Assert.Equal(0, saved.FolderConfig.Count)
+        Assert.False(File.Exists(Common.FilePathContactsXMLLocal))
+    End Sub
+
+End Class
