@@ -43,7 +43,7 @@ Partial Public Class dsConfig
     ''' folders keep their own folders there). It is the local config folder, the same one whose
     ''' config.xml NetworkConfig reads the local folders from.
     ''' </summary>
-    Public Shared folderPathConfigDyn As String = FolderPathConfigDefault
+    Public Shared folderPathConfigDyn As String = Common.FolderPathConfigLocal
 
     ''' <summary>Every load and save of any instance runs under this lock, so no thread reads a half-written file.</summary>
     Private Shared ReadOnly FileLock As New Object
@@ -115,23 +115,16 @@ Partial Public Class dsConfig
 
 #Region "Load, save, reset"
 
-    ''' <summary>The local config folder: My.Resources.ConfigPath under the user's local application data.</summary>
-    Public Shared ReadOnly Property FolderPathConfigDefault As String
-        Get
-            Return String.Format(My.Resources.ConfigPath, Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
-        End Get
-    End Property
-
     ''' <summary>The config file for a path: a path ending in .xml is the file itself, any other path a folder holding config.xml.</summary>
     Public Shared Function ConfigFilePath(path As String) As String
-        If String.IsNullOrWhiteSpace(path) Then path = FolderPathConfigDefault
+        If String.IsNullOrWhiteSpace(path) Then path = Common.FolderPathConfigLocal
         If path.EndsWith(".xml", StringComparison.OrdinalIgnoreCase) Then Return path
         Return path.TrimEnd("\"c, "/"c) & "\config.xml"
     End Function
 
     ''' <summary>Loads the local config.xml.</summary>
     Public Sub LoadConfig()
-        LoadConfig(FolderPathConfigDefault)
+        LoadConfig(Common.FolderPathConfigLocal)
     End Sub
 
     ''' <summary>
@@ -182,7 +175,7 @@ Partial Public Class dsConfig
 
     ''' <summary>Saves to the local config.xml.</summary>
     Public Sub SaveConfig()
-        SaveConfig(FolderPathConfigDefault)
+        SaveConfig(Common.FolderPathConfigLocal)
     End Sub
 
     ''' <summary>
