@@ -1,0 +1,63 @@
+Imports TordeZa
+
+''' <summary>
+''' 005's TAPI and ISDN lines: the control's call states become CallInfo for FindNumber, through
+''' frmMain's own handlers, with the line stand-ins raising the events.
+''' </summary>
+<Collection("TordeZa")>
+Public Class LineTests
+
+    Private Shared Function StartWith(tapi As Boolean, msn As String) As frmMain
+        Dim seed As New dsConfig
+        seed.LoadConfig()
+        seed.AppConfigValues.TAPI = tapi
+        seed.AppConfigValues.TAPILine = "TAPI-Line"
+        seed.AppConfigValues.TimeBetweenSameNumberCallsInS = 0
+        seed.MSNConfig.Clear()
+        If msn IsNot Nothing Then seed.MSNConfig.Rows.Add(msn, "Büro")
+        seed.SaveConfig()
+        File.Delete(Common.FilePathLastCallsLocal)
+        ' The form's default instance, as the program runs it: its work items reach it as frmMain.
+        Return TordeZa.My.MyProject.Forms.frmMain
+    End Function
+
+    ''' <summary>Pumps the message loop until the stand-in's timer has raised its events (at most 5 s).</summary>
+    Private Shared Sub Pump(Optional calls As Integer = 0)
+        Dim until = Date.Now.AddSeconds(If(calls = 0, 1.5, 5))
+        While Date.Now < until AndAlso (calls = 0 OrElse frmMain.LastCalls.Count < calls)
+            Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    <Fact>
+    Public Sub Tapi_OfferedAndDialledCalls_BecomeIncomingAndOutgoingCalls()
+        Using frm = StartWith(True, Nothing)
+            TAPIEXLib.TAPIExCtl.Simulate("incoming 0301234567")
+            Pump(1)
+            Assert.Equal("0301234567", frmMain.LastCalls(0).Number)
+            Assert.False(frmMain.LastCalls(0).Out)
+
+            TAPIEXLib.TAPIExCtl.Simulate("outgoing 0897654321")
+            Pump(2)
+            Assert.Equal("0897654321", frmMain.LastCalls(0).Number)
+            Assert.True(frmMain.LastCalls(0).Out)
+            Assert.Equal(2, frmMain.LastCalls.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Capi_CallsForOtherMsnsAreIgnored()
+        Using frm = StartWith(False, "201")
+            AxISDNPhoneCtlProject.AxISDNPhone.Simulate("incoming 0301234567 999")
+            Pump()
+            Assert.Empty(frmMain.LastCalls)
+            AxISDNPhoneCtlProject.AxISDNPhone.Simulate("disconnect")
+
+            AxISDNPhoneCtlProject.AxISDNPhone.Simulate("incoming 0301234567 201")
+            Pump(1)
+            Assert.Equal("201", frmMain.LastCalls.Single().Msn)
+        End Using
+    End Sub
+
+End Class
