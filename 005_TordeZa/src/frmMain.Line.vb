@@ -225,6 +225,11 @@ Partial Class frmMain
                 Case TK.CallState.States.Connected
                     If item IsNot Nothing Then CallConnected(item)
                 Case TK.CallState.States.Disconnected
+                    ' An idle OpenScape device reports no call id: it ends the line's last call.
+                    If item Is Nothing AndAlso key = "-1" AndAlso lineCalls.Count > 0 Then
+                        key = lineCalls.Keys.Last()
+                        item = lineCalls(key)
+                    End If
                     If item Is Nothing Then Return
                     lineCalls.Remove(key)
                     CallEnded(item)

@@ -326,8 +326,7 @@ Class OpenScape
             End If
 
             Try
-                'testIP
-                Hostname = "192.168.3.10"
+                Hostname = MainFrm.Config.AppConfigValues.IPPABX
 
             Catch
                 '*** IP Adresse konnte nicht geändert werden, weil nicht ausgefullt
