@@ -258,7 +258,7 @@ Public Class NumberHelper
     End Function
 
     Public Shared Sub SaveContactsDataTable(tbl As DataTable)
-        If tbl Is Nothing OrElse (Not Common.Config.CRM) <> 0 Then Exit Sub
+        If tbl Is Nothing OrElse Common.Config.CRM = 0 Then Exit Sub
         Try
             Dim ds = tbl.DataSet
             ' A table without a DataSet is wrapped in a new one so WriteXml can run. Disposing ds

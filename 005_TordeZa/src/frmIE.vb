@@ -1,6 +1,6 @@
 ''' <summary>
-''' Shows CRM web pages, one tab a page. Where no browser control can run (e.g. under Mono without
-''' a browser engine) the tab shows the page's address, which opens in the system's browser.
+''' Shows CRM web pages, one tab a page: the page's address, which opens in the system's browser,
+''' above the browser control (which stays blank under Mono without a browser engine).
 ''' </summary>
 Public Class frmIE
     Inherits DevExpress.XtraEditors.XtraForm
@@ -21,10 +21,11 @@ Public Class frmIE
             browser.Navigate(url)
         Catch ex As Exception
             page.Controls.Clear()
-            Dim link As New LinkLabel With {.Text = url, .Dock = DockStyle.Top, .Height = 40}
-            AddHandler link.LinkClicked, Sub() Process.Start(url)
-            page.Controls.Add(link)
         End Try
+        ' Mono's WebBrowser stays blank without a browser engine and throws nothing, so the address is always shown.
+        Dim link As New LinkLabel With {.Text = url, .Dock = DockStyle.Top, .Height = 40}
+        AddHandler link.LinkClicked, Sub() Process.Start(url)
+        page.Controls.Add(link)
         tabs.TabPages.Add(page)
         tabs.SelectedTab = page
     End Sub

@@ -128,7 +128,7 @@ Partial Class frmMain
 
     Private Sub TimerSync_Tick(sender As Object, e As EventArgs) Handles TimerSync.Tick
         If flagCRM Then
-            cmdCrmIndexing.PerformClick()
+            cmdCrmIndexing_Click(cmdCrmIndexing, EventArgs.Empty)
         Else
             IndexContacts(False)
         End If

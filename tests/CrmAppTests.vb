@@ -1,0 +1,112 @@
+Imports System.Net
+Imports System.Threading
+Imports System.Xml
+Imports Elledex.Crm
+Imports TordeZa
+
+''' <summary>
+''' 005's other sources of callers, through its own classes: the CRM index that Worker.CrmWorker builds
+''' against stubs/CrmServer (the SDK path, whose login ServerConnection reads from its configuration), and
+''' the answer of the Swiss phone book service, read from a saved answer file (the service's address is
+''' fixed in SearchCH, so no run here reaches it).
+''' </summary>
+<Collection("TordeZa")>
+Public Class CrmAppTests
+    Implements IClassFixture(Of CrmServerFixture)
+
+    Private ReadOnly crm As CrmServerFixture
+
+    Public Sub New(fixture As CrmServerFixture)
+        crm = fixture
+    End Sub
+
+    <Fact>
+    Public Sub CrmIndex_FindsTheCaller_AndTheCrmGetsThePhoneCall()
+        Dim previous = SynchronizationContext.Current
+        SynchronizationContext.SetSynchronizationContext(Nothing)
+        Dim config = Path.GetTempFileName()
+        Dim indexed As New ManualResetEventSlim()
+        Dim count = -1
+        Dim onIndexed As Worker.CrmWorker.IndexingCompleteEventEventHandler =
+            Sub(s, e)
+                count = CType(e, Worker.CrmWorker.IndexingCompleteEventArgs).Count
+                indexed.Set()
+            End Sub
+        AddHandler Worker.CrmWorker.IndexingCompleteEvent, onIndexed
+        Try
+            File.WriteAllLines(config, {"Server=" & crm.Url, "Organization=Muster", "User=anna", "Password=geheim"})
+            Environment.SetEnvironmentVariable("CRM_SERVERCONNECTION", config)
+            Common.Config.AppConfigValues.CRM = 1
+            Directory.CreateDirectory(Common.FolderPathConfigLocal)
+            Worker.CrmWorker.ConnectToCrm(crm.Url, "", "Muster", False, False)
+            Assert.True(indexed.Wait(TimeSpan.FromSeconds(60)), "the CRM was not indexed")
+            ' Saved as the contact index and read as the start reads it.
+            Assert.Equal(count, NumberHelper.ReadContactsDataTable().Rows.Count)
+
+            Common.flagCRM = True
+            Dim item = New Worker().Add(New IWorkerItem.Settings With {.PhoneNumber = "030 1234567", .PhoneNumberTAPI = "030 1234567", .CreateJournal = True})
+            Assert.IsType(Of Worker.CrmWorkerItem)(item)
+            item.FindContact(New CallInfo With {.Number = "0301234567"})
+            Assert.Equal("Bernd Roth", item.ItemSettings.Contact.FullName)
+            Dim crmId = item.ItemSettings.Contact.CRMID
+            Assert.True(Guid.TryParse(crmId, Nothing), "CRMID: " & crmId)
+            Dim deadline = DateTime.Now.AddSeconds(60)
+            Do Until crm.Dump().Split({vbLf}, StringSplitOptions.None).Any(Function(l) l.StartsWith("phonecall ") AndAlso l.Contains("contact:" & crmId))
+                Assert.True(DateTime.Now < deadline, "no phone call with the contact in the CRM")
+                Thread.Sleep(200)
+            Loop
+        Finally
+            RemoveHandler Worker.CrmWorker.IndexingCompleteEvent, onIndexed
+            Common.flagCRM = False
+            Common.Config.AppConfigValues.CRM = 0
+            Common.Contacts = Nothing
+            File.Delete(Common.FilePathContactsXMLLocal)
+            Environment.SetEnvironmentVariable("CRM_SERVERCONNECTION", Nothing)
+            File.Delete(config)
+            SynchronizationContext.SetSynchronizationContext(previous)
+        End Try
+    End Sub
+
+    ''' <summary>Notes each request to the phone book service and fails it: the service isn't reachable here.</summary>
+    Private Class PhoneBookRequests
+        Implements IWebRequestCreate
+        Public Shared ReadOnly Asked As New List(Of String)
+        Public Function Create(uri As Uri) As WebRequest Implements IWebRequestCreate.Create
+            Asked.Add(uri.ToString())
+            Throw New WebException("no phone book service here")
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Unlicensed, an unknown Swiss caller is not looked up; behind the licence check the lookup asks the
+    ''' service for the national number, and its answer (Atom with OpenSearch) gives name and address.
+    ''' </summary>
+    <Fact>
+    Public Sub SearchCH_OnlyBehindTheLicence_AnswerGivesNameAndAddress()
+        WebRequest.RegisterPrefix("http://tel.search.ch/", New PhoneBookRequests())
+        Common.flagLic = False
+        Common.flagCRM = True
+        Try
+            Dim item = New Worker().Add(New IWorkerItem.Settings With {.PhoneNumber = "0041443334455", .PhoneNumberTAPI = "0041443334455"})
+            item.FindContact(New CallInfo With {.Number = "0041443334455"})
+            Assert.Empty(PhoneBookRequests.Asked)
+            Assert.Equal("0041443334455", item.ItemSettings.Contact.TelephoneNumber)
+            Assert.Throws(Of WebException)(Sub() Worker.FindContactFromWeb("+41443334455", item.ItemSettings))
+            Assert.Equal("http://tel.search.ch/api/?was=0443334455&key=YOUR_SEARCH_CH_API_KEY", PhoneBookRequests.Asked.Single())
+        Finally
+            Common.flagCRM = False
+        End Try
+
+        Dim answer As New XmlDocument()
+        answer.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "searchch-answer.xml"))
+        Dim parse = GetType(SearchCH).GetMethod("GenerateContacts", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim hit = CType(parse.Invoke(Nothing, {answer}), List(Of ContactItem)).Single()
+        Assert.Equal("Muster Treuhand AG", hit.CompanyName)
+        Assert.Equal("Bahnhofstrasse 12", hit.Street & " " & hit.HouseNumber)
+        Assert.Equal("8001 Zürich", hit.PostalCode & " " & hit.City)
+        Assert.Equal("Zürich", hit.State)
+        Assert.Equal("+41443334455", hit.TelephoneNumber)
+        Assert.Equal("info@treuhand.example", hit.EmailAddress)
+    End Sub
+
+End Class
