@@ -22,7 +22,7 @@ Public Class ProfilManager
     ''' <summary>
     ''' Path to phone executable
     ''' </summary>
-    Public Shared pathPhone As String = Application.StartupPath & "\TordeZa.exe"
+    Public Shared pathPhone As String = Path.Combine(Application.StartupPath, "TordeZa.exe")
 
     ''' <summary>
     ''' Path to Standard-profile
