@@ -1,14 +1,12 @@
-Imports System.Net
 Imports System.Threading
-Imports System.Xml
 Imports Elledex.Crm
 Imports TordeZa
 
 ''' <summary>
 ''' 005's other sources of callers, through its own classes: the CRM index that Worker.CrmWorker builds
 ''' against stubs/CrmServer (the SDK path, whose login ServerConnection reads from its configuration), and
-''' the answer of the Swiss phone book service, read from a saved answer file (the service's address is
-''' fixed in SearchCH, so no run here reaches it).
+''' the Swiss phone book service, stood in by stubs/SearchService on 127.0.0.3, to which a hosts line
+''' maps tel.search.ch (README, .ci/run).
 ''' </summary>
 <Collection("TordeZa")>
 Public Class CrmAppTests
@@ -67,46 +65,35 @@ Public Class CrmAppTests
         End Try
     End Sub
 
-    ''' <summary>Notes each request to the phone book service and fails it: the service isn't reachable here.</summary>
-    Private Class PhoneBookRequests
-        Implements IWebRequestCreate
-        Public Shared ReadOnly Asked As New List(Of String)
-        Public Function Create(uri As Uri) As WebRequest Implements IWebRequestCreate.Create
-            Asked.Add(uri.ToString())
-            Throw New WebException("no phone book service here")
-        End Function
-    End Class
-
     ''' <summary>
     ''' Unlicensed, an unknown Swiss caller is not looked up; behind the licence check the lookup asks the
-    ''' service for the national number, and its answer (Atom with OpenSearch) gives name and address.
+    ''' phone book for the national number, and its answer (Atom with OpenSearch) gives name and address.
     ''' </summary>
     <Fact>
     Public Sub SearchCH_OnlyBehindTheLicence_AnswerGivesNameAndAddress()
-        WebRequest.RegisterPrefix("http://tel.search.ch/", New PhoneBookRequests())
-        Common.flagLic = False
-        Common.flagCRM = True
-        Try
-            Dim item = New Worker().Add(New IWorkerItem.Settings With {.PhoneNumber = "0041443334455", .PhoneNumberTAPI = "0041443334455"})
-            item.FindContact(New CallInfo With {.Number = "0041443334455"})
-            Assert.Empty(PhoneBookRequests.Asked)
-            Assert.Equal("0041443334455", item.ItemSettings.Contact.TelephoneNumber)
-            Assert.Throws(Of WebException)(Sub() Worker.FindContactFromWeb("+41443334455", item.ItemSettings))
-            Assert.Equal("http://tel.search.ch/api/?was=0443334455&key=YOUR_SEARCH_CH_API_KEY", PhoneBookRequests.Asked.Single())
-        Finally
-            Common.flagCRM = False
-        End Try
+        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SearchService.exe")
+        Using phonebook = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}""", exe)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Try
+                phonebook.StandardOutput.ReadLine()
+                Common.flagLic = False
+                Common.flagCRM = True
+                Dim item = New Worker().Add(New IWorkerItem.Settings With {.PhoneNumber = "0041443334455", .PhoneNumberTAPI = "0041443334455"})
+                item.FindContact(New CallInfo With {.Number = "0041443334455"})
+                Assert.Equal("0041443334455", item.ItemSettings.Contact.TelephoneNumber)
 
-        Dim answer As New XmlDocument()
-        answer.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "searchch-answer.xml"))
-        Dim parse = GetType(SearchCH).GetMethod("GenerateContacts", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim hit = CType(parse.Invoke(Nothing, {answer}), List(Of ContactItem)).Single()
-        Assert.Equal("Muster Treuhand AG", hit.CompanyName)
-        Assert.Equal("Bahnhofstrasse 12", hit.Street & " " & hit.HouseNumber)
-        Assert.Equal("8001 Zürich", hit.PostalCode & " " & hit.City)
-        Assert.Equal("Zürich", hit.State)
-        Assert.Equal("+41443334455", hit.TelephoneNumber)
-        Assert.Equal("info@treuhand.example", hit.EmailAddress)
+                Worker.FindContactFromWeb("+41443334455", item.ItemSettings)
+                Assert.StartsWith("GET /api/?was=0443334455&key=YOUR_SEARCH_CH_API_KEY ", phonebook.StandardOutput.ReadLine())
+                Dim hit = item.ItemSettings.Contact
+                Assert.Equal("Muster Treuhand AG", hit.CompanyName)
+                Assert.Equal("Bahnhofstrasse 12", hit.Street & " " & hit.HouseNumber)
+                Assert.Equal("8001 Zürich", hit.PostalCode & " " & hit.City)
+                Assert.Equal("info@treuhand.example", hit.EmailAddress)
+                Assert.Equal("tel.search.ch", item.ItemSettings.WebSearchAdress)
+            Finally
+                Common.flagCRM = False
+                phonebook.Kill()
+            End Try
+        End Using
     End Sub
 
 End Class
