@@ -17,7 +17,7 @@ Public Class ADUserForm
         ' An empty or blank group reads every user, so the operator must confirm first; answering
         ' No leaves the grid as it was.
         If String.IsNullOrWhiteSpace(TextEditSearchGroup.Text) Then
-            If ShowMsgBox(Me, String.Format("Das Auslesen aller Benutzer kann längere Zeit in Anspruch nehmen.{0}{0} Wir empfehlen die Suche nach einer Gruppe, da auch nur dann das spätere Synchronisieren bestehender " & _
+            If Extensions.ShowMsgBox(Me, String.Format("Das Auslesen aller Benutzer kann längere Zeit in Anspruch nehmen.{0}{0} Wir empfehlen die Suche nach einer Gruppe, da auch nur dann das spätere Synchronisieren bestehender " & _
                               "Kontakte gewährleistet werden kann!{0}{0}" & _
                               "Es werden nur die ersten {1} Kontakte angezeigt!{0}{0}" & _
                               "Mächten Sie nun ALLE Kontakte auslesen", vbCrLf, ADUserSearchLimit), MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then

@@ -209,7 +209,7 @@ Public Class ActiveDirectory
     ''' </summary>
     Public Shared Sub GetADUserGroups(ByRef tmpRoot As DirectoryEntry, ByRef user As ADUser)
         Try
-            Using tmpSearch As New DirectorySearcher(tmpRoot, "((objectClass=group))")
+            Using tmpSearch As New DirectorySearcher(tmpRoot, "(objectClass=group)")
                 For Each tmpSearchResult As SearchResult In tmpSearch.FindAll
                     Try
                         Dim colVar As ResultPropertyValueCollection = tmpSearchResult.Properties("member")

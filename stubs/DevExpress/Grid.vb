@@ -85,6 +85,11 @@ Namespace DevExpress.XtraGrid
             AddHandler Grid.Sorted, Sub(s, e) TryCast(_mainView, GridView)?.UserSorted()
             AddHandler Grid.CellFormatting, AddressOf FormatCell
             AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
+            ' Validating the control (ValidateChildren) posts the editor and the focused row, as the real grid does.
+            AddHandler Validating, Sub(s, e)
+                                       Grid.EndEdit()
+                                       Source?.EndEdit()
+                                   End Sub
             Controls.Add(Grid)
         End Sub
 

@@ -53,7 +53,12 @@ Namespace PGK.Extensions
         ''' <summary>True where the structure equals its default value.</summary>
         <Extension()>
         Public Function IsEmpty(Of T As Structure)(value As T) As Boolean
-            Return value.Equals(Nothing)
+            Return value.Equals(New T)
+        End Function
+
+        <Extension()>
+        Public Function IsNotEmpty(Of T As Structure)(value As T) As Boolean
+            Return Not value.Equals(New T)
         End Function
 
     End Module
