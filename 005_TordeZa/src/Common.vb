@@ -18,9 +18,9 @@ Public Module Common
     ''' <summary>The last power mode the system reported ("Resume", "Suspend", …); empty until one is.</summary>
     Public CurrentPowerMode As String
 
-    Public ReadOnly FolderPathConfigLocal As String = String.Format(My.Resources.ConfigPath, Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
+    Public ReadOnly FolderPathConfigLocal As String = NetworkConfig.LocalConfigFolderPath
     Public ReadOnly FilePathLoginLocal As String = IO.Path.Combine(FolderPathConfigLocal, "login.dat")
     Public ReadOnly FilePathLastCallsLocal As String = IO.Path.Combine(FolderPathConfigLocal, "lastcalls.dat")
-    Public ReadOnly FilePathContactsXMLLocal As String = IO.Path.Combine(FolderPathConfigLocal, "contacts.xml")
+    Public ReadOnly FilePathContactsXMLLocal As String = IO.Path.Combine(FolderPathConfigLocal, "Contacts.xml")
 
 End Module

@@ -122,11 +122,16 @@ Public Module Helper
         Return If(IsNumeric(value), CType(CInt(value), Updateinterval), Updateinterval.Wöchentlich)
     End Function
 
+    ''' <summary>Writes a value of the user's Software\TordeZa.</summary>
+    Public Sub SetRegValue(name As String, value As Object)
+        Using key = Registry.CurrentUser.CreateSubKey(RegKeyPath)
+            key.SetValue(name, value)
+        End Using
+    End Sub
+
     ''' <summary>Notes the time of this update check; the update timer counts the interval from it.</summary>
     Public Sub SetLastUpdateCheck()
-        Using key = Registry.CurrentUser.CreateSubKey(RegKeyPath)
-            key.SetValue("LastUpdateCheck", Date.Now.ToString("s"))
-        End Using
+        SetRegValue("LastUpdateCheck", Date.Now.ToString("s"))
     End Sub
 
 End Module

@@ -215,28 +215,38 @@ Partial Class frmMain
     Private Sub Line_NewCallState(cs As TK.CallState) Handles fritzbox.NewCallState, openscape.NewCallState
         Try
             Dim key = If(cs.CallIDStr.IsNotEmptyOrWhiteSpace, cs.CallIDStr, cs.CallID.ToString())
-            Dim item As IWorkerItem = Nothing
-            lineCalls.TryGetValue(key, item)
             Select Case cs.State
                 Case TK.CallState.States.Ringing, TK.CallState.States.Dialing
-                    If item IsNot Nothing Then Return
-                    item = FindNumber(New CallInfo With {.Number = cs.Number, .Msn = cs.MSN, .CallID = cs.CallID, .Out = cs.Outgoing, .calltime = Date.Now})
-                    If item IsNot Nothing Then lineCalls(key) = item
+                    LineCallStarted(key, New CallInfo With {.Number = cs.Number, .Msn = cs.MSN, .CallID = cs.CallID, .Out = cs.Outgoing, .calltime = Date.Now})
                 Case TK.CallState.States.Connected
-                    If item IsNot Nothing Then CallConnected(item)
+                    LineCallConnected(key)
                 Case TK.CallState.States.Disconnected
                     ' An idle OpenScape device reports no call id: it ends the line's last call.
-                    If item Is Nothing AndAlso key = "-1" AndAlso lineCalls.Count > 0 Then
-                        key = lineCalls.Keys.Last()
-                        item = lineCalls(key)
-                    End If
-                    If item Is Nothing Then Return
-                    lineCalls.Remove(key)
-                    CallEnded(item)
+                    If key = "-1" AndAlso Not lineCalls.ContainsKey(key) AndAlso lineCalls.Count > 0 Then key = lineCalls.Keys.Last()
+                    LineCallEnded(key)
             End Select
         Catch ex As Exception
             Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
         End Try
+    End Sub
+
+    ''' <summary>A new call on a line, by the line's key for it: signalled once.</summary>
+    Private Sub LineCallStarted(key As String, info As CallInfo)
+        If lineCalls.ContainsKey(key) Then Return
+        Dim item = FindNumber(info)
+        If item IsNot Nothing Then lineCalls(key) = item
+    End Sub
+
+    Private Sub LineCallConnected(key As String)
+        Dim item As IWorkerItem = Nothing
+        If lineCalls.TryGetValue(key, item) Then CallConnected(item)
+    End Sub
+
+    Private Sub LineCallEnded(key As String)
+        Dim item As IWorkerItem = Nothing
+        If Not lineCalls.TryGetValue(key, item) Then Return
+        lineCalls.Remove(key)
+        CallEnded(item)
     End Sub
 
     ''' <summary>The call was answered: its work item does the settings' connected work and times the call.</summary>
@@ -291,21 +301,15 @@ Partial Class frmMain
     Private Sub TAPI_OnCallStateChange(m_Call As TAPIEXLib.ITAPICall, NewState As TAPIEXLib.TAPI_CALLSTATE) Handles TAPI.OnCallStateChange
         Try
             Dim key = "TAPI" & m_Call.CallID
-            Dim item As IWorkerItem = Nothing
-            lineCalls.TryGetValue(key, item)
             Select Case NewState
                 Case TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_OFFERING, TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_DIALING, TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_PROCEEDING, TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_RINGBACK
-                    If item IsNot Nothing Then Return
                     Dim out = NewState <> TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_OFFERING
-                    item = FindNumber(New CallInfo With {.Number = If(out, m_Call.CalledID, m_Call.CallerID), .Msn = If(out, m_Call.CallerID, m_Call.CalledID), .CallID = m_Call.CallID, .Out = out,
-                                                          .Intern = (m_Call.Origin And TAPIEXLib.LINECALLORIGIN.CALLORIGIN_INTERNAL) <> 0, .calltime = Date.Now})
-                    If item IsNot Nothing Then lineCalls(key) = item
+                    LineCallStarted(key, New CallInfo With {.Number = If(out, m_Call.CalledID, m_Call.CallerID), .Msn = If(out, m_Call.CallerID, m_Call.CalledID), .CallID = m_Call.CallID, .Out = out,
+                                                            .Intern = (m_Call.Origin And TAPIEXLib.LINECALLORIGIN.CALLORIGIN_INTERNAL) <> 0, .calltime = Date.Now})
                 Case TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_CONNECTED
-                    If item IsNot Nothing Then CallConnected(item)
+                    LineCallConnected(key)
                 Case TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_DISCONNECTED, TAPIEXLib.TAPI_CALLSTATE.CALLSTATE_IDLE
-                    If item Is Nothing Then Return
-                    lineCalls.Remove(key)
-                    CallEnded(item)
+                    LineCallEnded(key)
             End Select
         Catch ex As Exception
             Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
@@ -328,20 +332,15 @@ Partial Class frmMain
     ''' <summary>A call on the ISDN card for one of the MSNs of the settings (or any, where none is set).</summary>
     Private Sub AxISDNPhone1_IncomingCall(sender As Object, e As AxISDNPhoneCtlProject.__ISDNPhone_IncomingCallEvent) Handles AxISDNPhone1.IncomingCall
         If Config.MSNConfig.Count > 0 AndAlso Not Config.MSNConfig.Any(Function(m) m.MSN = e.calledNumber) Then Return
-        Dim item = FindNumber(New CallInfo With {.Number = e.callingNumber, .Msn = e.calledNumber, .calltime = Date.Now})
-        If item IsNot Nothing Then lineCalls("CAPI") = item
+        LineCallStarted("CAPI", New CallInfo With {.Number = e.callingNumber, .Msn = e.calledNumber, .calltime = Date.Now})
     End Sub
 
     Private Sub AxISDNPhone1_Connected(sender As Object, e As AxISDNPhoneCtlProject.__ISDNPhone_ConnectedEvent) Handles AxISDNPhone1.Connected
-        Dim item As IWorkerItem = Nothing
-        If lineCalls.TryGetValue("CAPI", item) Then CallConnected(item)
+        LineCallConnected("CAPI")
     End Sub
 
     Private Sub AxISDNPhone1_Disconnected(sender As Object, e As AxISDNPhoneCtlProject.__ISDNPhone_DisconnectedEvent) Handles AxISDNPhone1.Disconnected
-        Dim item As IWorkerItem = Nothing
-        If Not lineCalls.TryGetValue("CAPI", item) Then Return
-        lineCalls.Remove("CAPI")
-        CallEnded(item)
+        LineCallEnded("CAPI")
     End Sub
 #End Region
 

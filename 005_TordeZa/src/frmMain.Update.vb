@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 ''' <summary>
 ''' The update check of frmMain: the tray menu item and the update timer start TordeZaUpdate.exe beside
 ''' TordeZa.exe; AutoUpdate switches the timer, and the interval chosen is kept in the registry.
@@ -35,9 +33,7 @@ Partial Class frmMain
     Private Sub cboAutoUpdateTime_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboAutoUpdateTime.SelectedIndexChanged
         ' The designer and InitForm set the text too; only the user's choice in the open window is kept.
         If Not Visible OrElse cboAutoUpdateTime.SelectedIndex < 0 Then Return
-        Using key = Registry.CurrentUser.CreateSubKey("Software\TordeZa")
-            key.SetValue("UpdateInterval", CInt([Enum].GetValues(GetType(Updateinterval))(cboAutoUpdateTime.SelectedIndex)))
-        End Using
+        SetRegValue("UpdateInterval", CInt([Enum].GetValues(GetType(Updateinterval))(cboAutoUpdateTime.SelectedIndex)))
     End Sub
 
 End Class
