@@ -89,4 +89,35 @@ Public Class SettingsTests
         Assert.False(File.Exists(Common.FilePathContactsXMLLocal))
     End Sub
 
+    <Fact>
+    Public Sub Reload_WithAnEditInProgress_CloseDropsItAndSaveKeepsIt()
+        Dim seed As New dsConfig
+        seed.LoadConfig()
+        seed.AppConfigValues.IPPABX = "pbx.example"
+        seed.SaveConfig()
+        File.Delete(dsConfig.ConfigFilePath(Nothing) & ".bak")
+
+        Using frm As New frmMain()
+            frm.ToolStripMenuItemSetup.PerformClick()
+            frm.XtraTabControl1.SelectedTabPage = frm.XtraTabPageLicense
+            System.Windows.Forms.Application.DoEvents()
+            frm.txtLizenzName.Text = "Muster GmbH"
+            frm.ToolStripClose.PerformClick()
+            Assert.Equal("", frm.Config.AppConfigValues.LizenzName)
+            Assert.Equal("pbx.example", frm.Config.AppConfigValues.IPPABX)
+
+            frm.ToolStripMenuItemSetup.PerformClick()
+            frm.XtraTabControl1.SelectedTabPage = frm.XtraTabPageTelephoneOptions
+            System.Windows.Forms.Application.DoEvents()
+            frm.ComboBoxEditTAPIReconnect.SelectedItem = "2"
+            frm.ToolStripSave.PerformClick()
+            Assert.Equal(2.0, frm.Config.AppConfigValues.TAPIReconnectTimeHours)
+        End Using
+        Assert.False(File.Exists(dsConfig.ConfigFilePath(Nothing) & ".bak"))
+        Dim saved As New dsConfig
+        saved.LoadConfig()
+        Assert.Equal(2.0, saved.AppConfigValues.TAPIReconnectTimeHours)
+        Assert.Equal("pbx.example", saved.AppConfigValues.IPPABX)
+    End Sub
+
 End Class

@@ -137,27 +137,40 @@ Partial Public Class dsConfig
     Public Sub LoadConfig(path As String)
         Dim file = ConfigFilePath(path)
         SyncLock FileLock
-            Clear()
+            Dim loaded As New dsConfig
             Dim exists = IO.File.Exists(file)
             If exists Then
                 Try
-                    ReadXml(file, XmlReadMode.IgnoreSchema)
+                    loaded.ReadXml(file, XmlReadMode.IgnoreSchema)
                 Catch ex As Exception
                     Logging.AddError("dsConfig.LoadConfig", ex, CType(-1, MsgBoxStyle), file)
-                    Clear()
+                    loaded = New dsConfig
                     Try
                         IO.File.Copy(file, file & ".bak", True)
                     Catch
                     End Try
                 End Try
             End If
-            If AppConfig.Count = 0 Then
-                AppConfig.AddAppConfigRow(AppConfig.NewAppConfigRow())
+            If loaded.AppConfig.Count = 0 Then
+                loaded.AppConfig.AddAppConfigRow(loaded.AppConfig.NewAppConfigRow())
             Else
-                Dim row = AppConfig(0)
+                Dim row = loaded.AppConfig(0)
                 If row.IsNull("LizenzCodeV6") AndAlso (row.LizenzName.Trim <> "" OrElse row.LizenzCode.Trim <> "") Then V4ConfigLoaded = True
                 row.FillDefaults()
             End If
+            ' The settings row comes in by a Merge, so the controls bound to it see one reset instead
+            ' of a row being added (under Mono a binding writes back while a row is being added, which
+            ' breaks the read); the grids' rows come in one by one, as Mono's grid expects.
+            Clear()
+            For Each table As DataTable In loaded.Tables
+                If table.TableName = "AppConfig" Then
+                    AppConfig.Merge(table)
+                Else
+                    For Each row As DataRow In table.Rows
+                        Tables(table.TableName).ImportRow(row)
+                    Next
+                End If
+            Next
             AcceptChanges()
             If Not exists AndAlso String.Equals(file, ConfigFilePath(Nothing), StringComparison.OrdinalIgnoreCase) Then SaveConfig(file)
         End SyncLock
@@ -187,13 +200,16 @@ Partial Public Class dsConfig
         Dim file = ConfigFilePath(path)
         SyncLock FileLock
             Try
+                ' A copy is written: its rows take pending edits with them, and the rows that controls
+                ' are bound to stay as they are (under Mono a binding writes back while a row changes).
+                Dim copy As New dsConfig
                 For Each table As DataTable In Tables
                     For Each row As DataRow In table.Rows
-                        If row.HasVersion(DataRowVersion.Proposed) Then row.EndEdit()
+                        If row.RowState <> DataRowState.Deleted Then copy.Tables(table.TableName).Rows.Add(row.ItemArray)
                     Next
                 Next
                 IO.Directory.CreateDirectory(file.Substring(0, Math.Max(0, file.LastIndexOfAny({"\"c, "/"c}))))
-                WriteXml(file, XmlWriteMode.WriteSchema)
+                copy.WriteXml(file, XmlWriteMode.WriteSchema)
             Catch ex As Exception
                 Logging.AddError("dsConfig.SaveConfig", ex, CType(-1, MsgBoxStyle), file)
             End Try

@@ -225,6 +225,8 @@ Partial Public Class frmMain
                 Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
             End Try
 
+            ' The options that follow the contact and journal choices are set as the saved values say.
+            Options_CheckedChanged(Me, EventArgs.Empty)
             ' flagOpen becomes True only when InitForm runs to this point. If the tab switching
             ' throws, the outer handler logs it and flagOpen keeps its previous value.
             flagOpen = True

@@ -8,12 +8,17 @@ Partial Class frmMain
 
 #Region "Settings toolbar"
     Private Sub ToolStripSave_Click(sender As Object, e As EventArgs) Handles ToolStripSave.Click
+        ' A row typed into the MSN grid is kept, an empty one that Mono's grid adds by itself is not.
+        DataGridView2.EndEdit()
+        Dim pending = TryCast(MSNConfigBindingSource.Current, DataRowView)
+        If pending IsNot Nothing AndAlso pending.IsNew AndAlso Not IsDBNull(pending("MSN")) Then MSNConfigBindingSource.EndEdit()
         ReloadConfig()
         Hide()
     End Sub
 
     ''' <summary>Hides the window; edits not saved are dropped by reading the configuration again.</summary>
     Private Sub ToolStripClose_Click(sender As Object, e As EventArgs) Handles ToolStripClose.Click
+        DataGridView2.CancelEdit()
         Config.LoadConfig()
         Hide()
     End Sub
@@ -25,7 +30,7 @@ Partial Class frmMain
 
 #Region "Check boxes"
     ''' <summary>The options that follow the contact and journal choices are enabled with them.</summary>
-    Private Sub Options_CheckedChanged(sender As Object, e As EventArgs) Handles CreateContactCheckEdit.CheckedChanged, CheckEditOpenContactOnOutGoingCalls.CheckedChanged,
+    Private Sub Options_CheckedChanged(sender As Object, e As EventArgs) Handles CreateContactCheckEdit.CheckedChanged, OpenContactInOLCheckEdit.CheckedChanged, CheckEditOpenContactOnOutGoingCalls.CheckedChanged,
         CheckEditAddNullContacts.CheckedChanged, JournalCheckEdit.CheckedChanged, JournalOpenCheckEdit.CheckedChanged, CheckEditOpenJournalOnOutgoingCall.CheckedChanged,
         CheckEditAddNullJournalEntries.CheckedChanged, CheckEditAddCategoriesJournalentry.CheckedChanged, CheckEditCreateTask.CheckedChanged, CheckEditCreateMailOnCall.CheckedChanged
         Dim contact = CreateContactCheckEdit.Checked OrElse OpenContactInOLCheckEdit.Checked
