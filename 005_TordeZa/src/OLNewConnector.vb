@@ -1004,7 +1004,7 @@ Partial Friend Class OLNew
                                           Dim linkalreadyexists As Boolean
                                           If entrID.IsEmptyOrWhiteSpace Then Return
                                           Try
-                                              item = ns.Session.GetMessageFromID(entrID)
+                                              item = ns.Session.GetItemFromID(entrID)
                                               linkalreadyexists = False
                                               For Each link In .Links
                                                   If link.entryid = item.EntryID Then linkalreadyexists = True
@@ -1158,7 +1158,7 @@ Partial Friend Class OLNew
             End If
             Dim entryid = OLNewHelper.GetJournalEntryID(CLng(JournalID))
             If entryid IsNot Nothing Then
-                ol = ns.Session.GetMessageFromID(entryid)
+                ol = ns.Session.GetItemFromID(entryid)
                 ' The item is only deleted while its subject and start still match the stored
                 ' ones.
                 If ol.Subject = Subject AndAlso ol.start = Start Then
