@@ -7,7 +7,7 @@ Public Module CommandLines
     Public Sub Check(args As IEnumerable(Of String))
         For Each arg In args
             Dim link = Text.RegularExpressions.Regex.Match(arg, "^(tel|callto):(//)?(?<number>\+?[0-9 /()-]{3,})$", Text.RegularExpressions.RegexOptions.IgnoreCase)
-            If link.Success Then Helper.MakeCall(link.Groups("number").Value)
+            If link.Success Then Helper.MakeCall(NumberHelper.GetPureNumber(link.Groups("number").Value))
         Next
     End Sub
 

@@ -21,7 +21,7 @@ Public Class frmSearch
 
     Private Sub cmdSuche_Click(sender As Object, e As EventArgs) Handles cmdSuche.Click
         If String.IsNullOrWhiteSpace(txtNumber.Text) Then Return
-        MainFrm.FindNumber(New CallInfo With {.Number = txtNumber.Text.Trim(), .calltime = Date.Now, .Search = True})
+        MainFrm.FindNumber(New CallInfo With {.Number = NumberHelper.GetPureNumber(txtNumber.Text), .calltime = Date.Now, .Search = True})
         If Config.AppConfigValues.SearchClose Then Hide()
     End Sub
 
