@@ -83,7 +83,9 @@ Partial Class frmMain
             Dim folder = TryCast(TryCast(row.DataBoundItem, DataRowView)?.Row, dsConfig.FolderConfigRow)
             If folder IsNot Nothing Then Config.FolderConfig.RemoveFolderConfigRow(folder)
         Next
+        DeleteIndexFiles()
         Config.SaveConfig()
+        IndexContacts(True)
     End Sub
 
     Private Sub ToolStripMenuItemRemoveAllFolders_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemRemoveAllFolders.Click
