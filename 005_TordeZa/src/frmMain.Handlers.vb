@@ -129,7 +129,7 @@ Partial Class frmMain
     ''' <summary>Ten minutes after the start the contacts are indexed once.</summary>
     Private Sub TimerStartup_Tick(sender As Object, e As EventArgs) Handles TimerStartup.Tick
         TimerStartup.Stop()
-        IndexContacts(False)
+        TimerSync_Tick(sender, e)
         TimerSync.Enabled = Config.AppConfigValues.AutoSyncEveryHour
     End Sub
 
