@@ -65,6 +65,44 @@ Public Class CrmAppTests
         End Try
     End Sub
 
+    ''' <summary>In CRM mode the startup timer indexes the CRM, as the hourly sync does, not the Outlook folders.</summary>
+    <Fact>
+    Public Sub StartupTimer_InCrmMode_IndexesTheCrm()
+        Dim config = Path.GetTempFileName()
+        Dim indexed As New ManualResetEventSlim()
+        Dim onIndexed As Worker.CrmWorker.IndexingCompleteEventEventHandler = Sub(s, e) indexed.Set()
+        AddHandler Worker.CrmWorker.IndexingCompleteEvent, onIndexed
+        Dim seed As New dsConfig
+        seed.LoadConfig()
+        Try
+            File.WriteAllLines(config, {"Server=" & crm.Url, "Organization=Muster", "User=anna", "Password=geheim"})
+            Environment.SetEnvironmentVariable("CRM_SERVERCONNECTION", config)
+            seed.AppConfigValues.CRM = 1
+            seed.AppConfigValues.CRMPath = crm.Url
+            seed.AppConfigValues.CRMOrganisation = "Muster"
+            seed.AppConfigValues.ShowIndexingCompletedCRM = False
+            seed.SaveConfig()
+            Using frm As New frmMain()
+                frm.TimerStartup.Interval = 1
+                Dim deadline = Date.Now.AddSeconds(30)
+                Do Until indexed.IsSet OrElse Date.Now > deadline
+                    Windows.Forms.Application.DoEvents()
+                    Thread.Sleep(20)
+                Loop
+                Assert.True(indexed.IsSet, "the startup timer did not index the CRM")
+            End Using
+        Finally
+            RemoveHandler Worker.CrmWorker.IndexingCompleteEvent, onIndexed
+            seed.AppConfigValues.CRM = 0
+            seed.SaveConfig()
+            Common.flagCRM = False
+            Common.Contacts = Nothing
+            File.Delete(Common.FilePathContactsXMLLocal)
+            Environment.SetEnvironmentVariable("CRM_SERVERCONNECTION", Nothing)
+            File.Delete(config)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Unlicensed, an unknown Swiss caller is not looked up; behind the licence check the lookup asks the
     ''' phone book for the national number, and its answer (Atom with OpenSearch) gives name and address.

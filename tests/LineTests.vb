@@ -47,6 +47,16 @@ Public Class LineTests
     End Sub
 
     <Fact>
+    Public Sub CalltoLink_IsDialledNormalised()
+        Using frm = StartWith(True, Nothing)
+            CommandLines.Check({"callto://+49 30 1234567"})
+            Pump(1)
+            Assert.Equal("0049301234567", frmMain.LastCalls.Single().Number)
+            Assert.True(frmMain.LastCalls(0).Out)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Capi_CallsForOtherMsnsAreIgnored()
         Using frm = StartWith(False, "201")
             AxISDNPhoneCtlProject.AxISDNPhone.Simulate("incoming 0301234567 999")

@@ -1,3 +1,4 @@
+Imports System.Data
 Imports TordeZa
 
 ''' <summary>
@@ -118,6 +119,38 @@ Public Class SettingsTests
         saved.LoadConfig()
         Assert.Equal(2.0, saved.AppConfigValues.TAPIReconnectTimeHours)
         Assert.Equal("pbx.example", saved.AppConfigValues.IPPABX)
+    End Sub
+
+    <Fact>
+    Public Sub RemoveFolder_DropsItsContactsFromTheIndex()
+        Dim seed As New dsConfig
+        seed.LoadConfig()
+        seed.AppConfigValues.ShowIndexingCompleted = False
+        seed.FolderConfig.Clear()
+        seed.FolderConfig.AddFolderConfigRow("\\Mailbox\Kontakte", "E1", "S1", "Outlook", Date.Today)
+        seed.SaveConfig()
+        Using ds As New DataSet, tbl = ds.Tables.Add("Index")
+            For Each col In {"ENTRYID", "Fullname", "BusinessTelephoneNumber"}
+                tbl.Columns.Add(col)
+            Next
+            tbl.Rows.Add("C1", "Max Muster", "0049301234567")
+            ds.WriteXml(Common.FilePathContactsXMLLocal, XmlWriteMode.WriteSchema)
+        End Using
+
+        Using frm As New frmMain()
+            frm.Show()
+            frm.DataGridView1.Rows(0).Selected = True
+            frm.OrdnerEnfernenToolStripMenuItem.PerformClick()
+            ' The folders that remain, none here, are indexed anew.
+            Dim deadline = Date.Now.AddSeconds(30)
+            Do Until File.Exists(Common.FilePathContactsXMLLocal) OrElse Date.Now > deadline
+                Windows.Forms.Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            frm.Config.AppConfigValues.TimeBetweenSameNumberCallsInS = 0
+            frm.FindNumber(New CallInfo With {.Number = "0301234567", .calltime = Date.Now})
+            Assert.True(String.IsNullOrEmpty(frmMain.LastCalls(0).FullName))
+        End Using
     End Sub
 
 End Class
