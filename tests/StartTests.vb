@@ -153,4 +153,27 @@ Public Class SettingsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The window as the tray menu opens it, with this machine's fonts: the licence buttons and the
+    ''' MSN grid's note lie whole inside their groups, and the page of the journal options, scrolled
+    ''' and shown again, still scrolls down to them.
+    ''' </summary>
+    <Fact>
+    Public Sub Settings_ControlsLieWholeInTheirGroupsAndPages()
+        Using frm As New frmMain()
+            frm.Show()
+            frm.ToolStripMenuItemSetup.PerformClick()
+            For Each ctl As Windows.Forms.Control In {frm.cmdLoadNetworkLicense, frm.cmdLizenzCheck, frm.LabelControl2}
+                Assert.True(New Drawing.Rectangle(Drawing.Point.Empty, ctl.Parent.ClientSize).Contains(ctl.Bounds), ctl.Name & " cut off")
+            Next
+            Dim page = frm.XtraTabPageAdditionalSettings
+            frm.XtraTabControl1.SelectedTab = page
+            page.AutoScrollPosition = New Drawing.Point(0, 10000)
+            frm.XtraTabControl1.SelectedTab = frm.XtraTabPageLicense
+            frm.XtraTabControl1.SelectedTab = page
+            Windows.Forms.Application.DoEvents()
+            Assert.True(frm.GroupControlAdditionalSettingsJournal.Bottom <= page.DisplayRectangle.Bottom)
+        End Using
+    End Sub
+
 End Class

@@ -440,7 +440,7 @@ Namespace DevExpress.XtraEditors
 
     Public Class LabelControl
         Inherits Label
-        Private _tip As String
+        Private _tip As String, _wrapWidth As Integer
 
         Public Sub New()
             AutoSize = True
@@ -448,6 +448,17 @@ Namespace DevExpress.XtraEditors
         End Sub
 
         Public ReadOnly Property Appearance As New AppearanceObject
+
+        ''' <summary>With WordWrap the text wraps at the width last given to the label, and the height follows the lines.</summary>
+        Public Overrides Function GetPreferredSize(proposedSize As Size) As Size
+            If Appearance.TextOptions.WordWrap <> WordWrap.Wrap Then Return MyBase.GetPreferredSize(proposedSize)
+            Return New Size(_wrapWidth, TextRenderer.MeasureText(Text, Font, New Size(_wrapWidth, 0), TextFormatFlags.WordBreak).Height)
+        End Function
+
+        Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
+            If (specified And BoundsSpecified.Width) <> 0 Then _wrapWidth = width
+            MyBase.SetBoundsCore(x, y, width, height, specified)
+        End Sub
 
         Public Property ToolTip As String
             Get
@@ -538,6 +549,12 @@ Namespace DevExpress.XtraTab
                 value?.Show()
             End Set
         End Property
+
+        ''' <summary>A page shown again lays out anew, so that its scroll range covers its controls again.</summary>
+        Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            SelectedTab?.PerformLayout()
+        End Sub
     End Class
 
     Public Class XtraTabPage
