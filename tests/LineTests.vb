@@ -17,6 +17,8 @@ Public Class LineTests
         If msn IsNot Nothing Then seed.MSNConfig.Rows.Add(msn, "Büro")
         seed.SaveConfig()
         File.Delete(Common.FilePathLastCallsLocal)
+        ' An earlier test's form keeps its control and line open: lost, its line takes no more calls.
+        TAPIEXLib.TAPIExCtl.Simulate("down TAPI-Line")
         ' The form's default instance, as the program runs it: its work items reach it as frmMain.
         Return TordeZa.My.MyProject.Forms.frmMain
     End Function
@@ -53,6 +55,23 @@ Public Class LineTests
             Pump(1)
             Assert.Equal("0049301234567", frmMain.LastCalls.Single().Number)
             Assert.True(frmMain.LastCalls(0).Out)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Tapi_PopupsAnswerButton_AnswersTheOfferedCall()
+        Using frm = StartWith(True, Nothing)
+            TAPIEXLib.TAPIExCtl.Simulate("incoming 0301234567")
+            Pump(1)
+            Dim info = frmMain.LastCalls(0)
+            Dim popup = Windows.Forms.Application.OpenForms.OfType(Of DevExpress.XtraBars.Alerter.AlertForm)().
+                First(Function(f) CType(f.Info.Tag, IWorkerItem).ItemSettings.IntCallID = info.IntCallID)
+            popup.Controls.OfType(Of Windows.Forms.FlowLayoutPanel)().Single().Controls.OfType(Of Windows.Forms.Button)().
+                Single(Function(b) CType(b.Tag, DevExpress.XtraBars.Alerter.AlertButton).Name = "alertButtonCall").PerformClick()
+            Pump()
+            ' Answered, not dialled back.
+            Assert.True(info.Connected)
+            Assert.DoesNotContain(frmMain.LastCalls, Function(c) c.Out)
         End Using
     End Sub
 

@@ -120,6 +120,19 @@ Partial Class frmMain
             Logging.Save(ex, Me)
         End Try
     End Sub
+
+    ''' <summary>Answers the popup's ringing call on the open line (OpenScape, TAPI).</summary>
+    Private Sub AnswerCall(item As IWorkerItem)
+        Try
+            If openscape IsNot Nothing Then
+                openscape.AnswerCallAsync()
+            ElseIf currLine IsNot Nothing Then
+                currLine.Calls.Cast(Of TAPIEXLib.ITAPICall)().FirstOrDefault(Function(c) c.CallID = item.ItemSettings.CallID)?.Answer()
+            End If
+        Catch ex As Exception
+            Logging.Save(ex, Me)
+        End Try
+    End Sub
 #End Region
 
 #Region "Signalling a call"
@@ -278,7 +291,7 @@ Partial Class frmMain
             Case "alertButtonJournal"
                 item.OpenJournal(True)
             Case "alertButtonCall"
-                Helper.MakeCall(item.ItemSettings.PhoneNumber)
+                AnswerCall(item)
             Case "alertButtonCallDrop"
                 DropCall()
             Case "alertButtonEmail"
