@@ -55,12 +55,12 @@ Public Class HotKey
         Application.AddMessageFilter(Me)
     End Sub
 
-    Public Sub AddHotKey(ByVal KeyCode As Keys, ByVal Modifiers As ModKey, ByVal HotKeyID As String)
+    Public Function AddHotKey(ByVal KeyCode As Keys, ByVal Modifiers As ModKey, ByVal HotKeyID As String) As Boolean
         Dim AtomID As Short
 
         Try
             ' Die HotKeyID darf nicht doppelt vorkommen
-            If mHotKeyIDList.ContainsKey(HotKeyID) = True Then Exit Sub
+            If mHotKeyIDList.ContainsKey(HotKeyID) = True Then Exit Function
 
             ' A repeated ID is ignored and the first key stays. The global atom for the ID
             ' string serves as the hotkey ID passed to Windows.
@@ -69,10 +69,11 @@ Public Class HotKey
             mHotKeyList.Add(AtomID, New HotKeyObject(KeyCode, Modifiers, HotKeyID))
 
             RegisterHotKey(mForm.Handle, AtomID, mHotKeyList(AtomID).Modifier, mHotKeyList(AtomID).HotKey)
+            Return True
         Catch ex As Exception
             Logging.Save(ex, Me, MsgBoxStyle.Critical, Nothing)
         End Try
-    End Sub
+    End Function
 
     Public Sub RemoveHotKey(ByVal HotKeyID As String)
         Dim AtomID As Short

@@ -162,7 +162,11 @@ Partial Class frmMain
     End Sub
 
     Private Sub cmdBuy_Click(sender As Object, e As EventArgs) Handles cmdBuy.Click
-        Process.Start("http://phone.elledex.de")
+        Try
+            Process.Start("http://phone.elledex.de")
+        Catch ex As Exception
+            Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
+        End Try
     End Sub
 
     ''' <summary>A licence file holds the licence name and the code, a line each.</summary>
@@ -219,7 +223,11 @@ Partial Class frmMain
     End Sub
 
     Private Sub ToolStripMenuItemFernwartung_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemFernwartung.Click
-        Process.Start("http://phone.elledex.de")
+        Try
+            Process.Start("http://phone.elledex.de")
+        Catch ex As Exception
+            Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
+        End Try
     End Sub
 
     Private Sub ToolStripMenuItemAutostart_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemAutostart.Click
@@ -260,8 +268,7 @@ Partial Class frmMain
             Return
         End If
         Config.AppConfigValues.HotKey = cboShortCut.Text
-        RegisterShortCut()
-        Extensions.ShowMsgBox(Me, LanguageStrings.FrmMain_ShortcutRegistered)
+        If RegisterShortCut() Then Extensions.ShowMsgBox(Me, LanguageStrings.FrmMain_ShortcutRegistered)
     End Sub
 
     ''' <summary>The shortcut takes the marked text as number: the dialling help shows it, or dials it at once.</summary>

@@ -51,11 +51,11 @@ Partial Class frmMain
         End With
     End Sub
 
-    ''' <summary>Registers the key and modifiers of the settings as the global shortcut.</summary>
-    Private Sub RegisterShortCut()
+    ''' <summary>Registers the key and modifiers of the settings as the global shortcut; False where it fails.</summary>
+    Private Function RegisterShortCut() As Boolean
         Try
             Dim key As Keys
-            If Not [Enum].TryParse(Config.AppConfigValues.HotKey, key) Then Return
+            If Not [Enum].TryParse(Config.AppConfigValues.HotKey, key) Then Return False
             Dim modifiers As HotKey.ModKey
             With Config.AppConfigValues
                 If .HotKeyAlt Then modifiers = modifiers Or HotKey.ModKey.ALT
@@ -65,11 +65,11 @@ Partial Class frmMain
             End With
             RemoveHotKey()
             If _GlobalHotKey Is Nothing Then _GlobalHotKey = New HotKey(Me)
-            _GlobalHotKey.AddHotKey(key, modifiers, ShortCutID)
+            Return _GlobalHotKey.AddHotKey(key, modifiers, ShortCutID)
         Catch ex As Exception
             Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
         End Try
-    End Sub
+    End Function
 
     Private Sub RemoveHotKey()
         _GlobalHotKey?.RemoveHotKey(ShortCutID)
