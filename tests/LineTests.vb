@@ -7,11 +7,11 @@ Imports TordeZa
 <Collection("TordeZa")>
 Public Class LineTests
 
-    Private Shared Function StartWith(tapi As Boolean, msn As String) As frmMain
+    Private Shared Function StartWith(tapi As Boolean, msn As String, Optional line As String = "TAPI-Line") As frmMain
         Dim seed As New dsConfig
         seed.LoadConfig()
         seed.AppConfigValues.TAPI = tapi
-        seed.AppConfigValues.TAPILine = "TAPI-Line"
+        seed.AppConfigValues.TAPILine = line
         seed.AppConfigValues.TimeBetweenSameNumberCallsInS = 0
         seed.MSNConfig.Clear()
         If msn IsNot Nothing Then seed.MSNConfig.Rows.Add(msn, "Büro")
@@ -87,6 +87,22 @@ Public Class LineTests
             Pump(1)
             Assert.Equal("201", frmMain.LastCalls.Single().Msn)
         End Using
+    End Sub
+
+    ''' <summary>Login Reset is in the tray menu on a line that keeps a saved login (FRITZ!Box), not on a TAPI line.</summary>
+    <Fact>
+    Public Sub LoginReset_ShowsOnTheFritzBoxLineOnly()
+        Common.DeactivateLogging = True
+        Try
+            Using frm = StartWith(True, Nothing, "FRITZ!Box")
+                Assert.True(frm.LoginResetToolStripMenuItem.Available)
+            End Using
+            Using frm = StartWith(True, Nothing)
+                Assert.False(frm.LoginResetToolStripMenuItem.Available)
+            End Using
+        Finally
+            Common.DeactivateLogging = False
+        End Try
     End Sub
 
 End Class

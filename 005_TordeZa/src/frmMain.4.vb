@@ -279,6 +279,8 @@ Partial Class frmMain
             Else
                 If reload Then fritzboxShowErrors = True
                 InitalizeTK()
+                ' Only the FRITZ!Box and OpenScape lines keep a saved login (FilePathLoginLocal).
+                LoginResetToolStripMenuItem.Visible = fritzbox.IsNotNull OrElse openscape.IsNotNull
                 If flagCRM Then
                     Me.Text = String.Format("{0} - {1}", LanguageStrings.FrmMain_CrmCaption, LanguageStrings.FrmMain_Settings)
                     Me.NotifyIcon1.Text = LanguageStrings.FrmMain_CrmCaption
