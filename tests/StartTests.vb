@@ -95,6 +95,7 @@ Public Class SettingsTests
         Dim seed As New dsConfig
         seed.LoadConfig()
         seed.AppConfigValues.IPPABX = "pbx.example"
+        seed.AppConfigValues.LizenzName = "Muster GmbH"
         seed.SaveConfig()
         File.Delete(dsConfig.ConfigFilePath(Nothing) & ".bak")
 
@@ -102,9 +103,9 @@ Public Class SettingsTests
             frm.ToolStripMenuItemSetup.PerformClick()
             frm.XtraTabControl1.SelectedTabPage = frm.XtraTabPageLicense
             System.Windows.Forms.Application.DoEvents()
-            frm.txtLizenzName.Text = "Muster GmbH"
+            frm.txtLizenzName.Text = "Beispiel AG"
             frm.ToolStripClose.PerformClick()
-            Assert.Equal("", frm.Config.AppConfigValues.LizenzName)
+            Assert.Equal("Muster GmbH", frm.Config.AppConfigValues.LizenzName)
             Assert.Equal("pbx.example", frm.Config.AppConfigValues.IPPABX)
 
             frm.ToolStripMenuItemSetup.PerformClick()
