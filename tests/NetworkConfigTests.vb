@@ -110,6 +110,32 @@ Public Class NetworkConfigTests
         Assert.All(users.Take(2), Sub(u) Guid.Parse(u.IDAD))
     End Sub
 
+    ''' <summary>TordeZa.exe, started by a network user who is no admin and has no licence, shows its notice and ends.</summary>
+    <Fact>
+    Public Sub Start_NetworkUserWithoutLicence_TordeZaEnds()
+        Dim home = Path.Combine(dir, "home")
+        Dim registry = Path.Combine(home, ".mono", "registry", "CurrentUser", "software", "tordeza")
+        Directory.CreateDirectory(registry)
+        File.WriteAllText(Path.Combine(registry, "values.xml"), $"<values><value name=""PathToNetworkConfig"" type=""string"">{dir}/config.xml</value></values>")
+        NetworkConfig.SetNetworkConfiguration(dir, {New Entry With {.UserName = Environment.UserName, .TapiLine = "TAPI-Line"}})
+        Dim networkSettings As New dsConfig
+        networkSettings.LoadConfig(dir)
+        networkSettings.SaveConfig(dir)
+
+        ' The test assembly may run from a shadow copy; TordeZa.exe is taken from the build folder.
+        Dim start As New ProcessStartInfo("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TordeZa.exe")}""") With {.UseShellExecute = False}
+        start.EnvironmentVariables("HOME") = home
+        start.EnvironmentVariables("TMPDIR") = home
+        start.EnvironmentVariables.Remove("XDG_DATA_HOME")
+        Using tordeza = Process.Start(start)
+            Dim ended = tordeza.WaitForExit(60000)
+            If Not ended Then tordeza.Kill()
+            Assert.True(ended, "TordeZa went on running")
+            Assert.Equal(0, tordeza.ExitCode)
+            Assert.True((tordeza.ExitTime - tordeza.StartTime).TotalSeconds > 5, "TordeZa ended before its notice")
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The dialogs of an import, as a user answers them: the group Telefonie, anna's login, OK,
     ''' and the default button (Yes, OK) of each message box (a form of System.Windows.Forms

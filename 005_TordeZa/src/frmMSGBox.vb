@@ -49,9 +49,15 @@ Public Class frmMSGBox
             Common.DeactivateLogging = True
 
             Application.Exit()
+            MainFrm?.ApplicationExit(True)
         Else
             Me.Close()
         End If
+    End Sub
+
+    ''' <summary>A box that ends TordeZa ends it however it is closed, also while frmMain is being made.</summary>
+    Private Sub frmMSGBox_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If closeElledexAfterDisplay Then MainFrm?.ApplicationExit(True)
     End Sub
 
     Private Sub SimpleButtonSendMail_Click(sender As Object, e As EventArgs) Handles SimpleButtonSendMail.Click

@@ -81,6 +81,9 @@ Partial Public Class frmMain
             Common.MainFrm = Me
 
             Start(False, False)
+            ' No message loop runs yet: an end that Start asked for (ApplicationExit disposes the
+            ' form) is carried out here.
+            If IsDisposed Then End
             ' Common.Config is only set after Start returns, so anything read during Start sees
             ' its earlier value.
             Common.Config = Config

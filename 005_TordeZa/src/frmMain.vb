@@ -32,6 +32,17 @@ Partial Public Class frmMain
 
     'Components for Design-Time
     Private components As System.ComponentModel.IContainer
+
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            ' Mono's NotifyIcon does not add itself to the container it is made with.
+            NotifyIcon1?.Dispose()
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
     Friend WithEvents CRMPathTextEdit As DevExpress.XtraEditors.TextEdit
     Friend WithEvents txtSimulateCall As DevExpress.XtraEditors.TextEdit
     Friend WithEvents cmdSimulateCall As DevExpress.XtraEditors.SimpleButton
