@@ -50,6 +50,7 @@ Public Class CrmServerFixture
 End Class
 
 ''' <summary>The CRM jobs of 004 through CrmTasks, called as 005's Worker.vb calls them, against stubs/CrmServer.</summary>
+<Collection("TordeZa")>
 Public Class CrmTests
     Implements IClassFixture(Of CrmServerFixture)
 
