@@ -161,7 +161,8 @@ Partial Class frmMain
         End If
     End Sub
 
-    Private Sub cmdBuy_Click(sender As Object, e As EventArgs) Handles cmdBuy.Click
+    ''' <summary>The buy button and Fernwartung open the web page; where no program opens it, that is logged.</summary>
+    Private Sub cmdBuy_Click(sender As Object, e As EventArgs) Handles cmdBuy.Click, ToolStripMenuItemFernwartung.Click
         Try
             Process.Start("http://phone.elledex.de")
         Catch ex As Exception
@@ -220,14 +221,6 @@ Partial Class frmMain
 
     Private Sub ToolStripMenuItemInfo_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemInfo.Click
         Extensions.ShowMsgBox(Me, String.Format("TordeZa - {0}{1}{2}", GetVersionTxt(), vbNewLine, GetLicTxt(Config)))
-    End Sub
-
-    Private Sub ToolStripMenuItemFernwartung_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemFernwartung.Click
-        Try
-            Process.Start("http://phone.elledex.de")
-        Catch ex As Exception
-            Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
-        End Try
     End Sub
 
     Private Sub ToolStripMenuItemAutostart_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItemAutostart.Click
