@@ -48,6 +48,23 @@ Public Class LineTests
         End Using
     End Sub
 
+    ''' <summary>With no journal chosen (the default), an answered call ends with no error and stays in the last calls.</summary>
+    <Fact>
+    Public Sub Tapi_AnsweredCallWithoutJournal_EndsWithoutError()
+        Dim errorLog = Common.FolderPathConfigLocal & "\errorlogFile.txt"
+        File.Delete(errorLog)
+        Using frm = StartWith(True, Nothing)
+            TAPIEXLib.TAPIExCtl.Simulate("incoming 0301234567")
+            Pump(1)
+            TAPIEXLib.TAPIExCtl.Simulate("connect 0301234567")
+            Pump()
+            TAPIEXLib.TAPIExCtl.Simulate("disconnect 0301234567")
+            Pump()
+            Assert.True(frmMain.LastCalls.Single().Connected)
+            Assert.False(File.Exists(errorLog) AndAlso File.ReadAllText(errorLog).Contains("StopJournal"), "StopJournal logged an error")
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CalltoLink_IsDialledNormalised()
         Using frm = StartWith(True, Nothing)

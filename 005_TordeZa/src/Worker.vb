@@ -890,11 +890,11 @@ Public Class Worker
         Public Sub StopJournal() Implements IWorkerItem.StopJournal
             Try
                 If Not timer.IsRunning Then Return
-                Dim oldDurationJournal = Journal.Duration
+                Dim oldDurationJournal = Journal?.Duration
                 timer.Stop()
                 If timer.ElapsedTicks = 0 Then
                     CheckJournal()
-                ElseIf Journal Is Nothing Then
+                ElseIf Journal Is Nothing AndAlso ItemSettings.CreateJournal Then
                     CreateJournal()
                 End If
 
