@@ -131,7 +131,7 @@ Public Class FritzBox
                                                                  Try
                                                                      zeile = streamr.ReadLine
                                                                  Catch ex As Exception
-                                                                     If Not ex.Message.Contains("WSACancelBlockingCall") Then AddError(Me, ex)
+                                                                     If Not ex.Message.Contains("WSACancelBlockingCall") AndAlso Not ex.Message.Contains("interrupted") Then AddError(Me, ex)
                                                                  End Try
                                                                  If zeile.IsNotEmptyOrWhiteSpace Then
                                                                      Dim newCallState = False
