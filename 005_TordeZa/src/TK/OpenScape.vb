@@ -365,7 +365,7 @@ Class OpenScape
                 Logging.AddError("Openscape-Login", Nothing, , errortext)
                 UserName = ""
                 Password = ""
-                Login(errortext)
+                Return Login(errortext)
             Else
                 LoggdIn = True
                 Return True
