@@ -157,8 +157,9 @@ Namespace DevExpress.XtraBars.Alerter
                 Controls.Add(New PictureBox With {.Image = info.Image, .SizeMode = PictureBoxSizeMode.Zoom, .Bounds = New Rectangle(8, 8, 48, 48)})
                 textLeft = 64
             End If
-            Dim label As New Label With {.Text = text, .AutoSize = True, .Location = New Point(textLeft, 8),
-                                         .MaximumSize = New Size(ClientSize.Width - textLeft - 8, 0)}
+            ' The text wraps at the popup's width; the label takes the height of its lines.
+            Dim label As New Label With {.Text = text, .Location = New Point(textLeft, 8),
+                                         .Size = TextRenderer.MeasureText(text, Font, New Size(ClientSize.Width - textLeft - 8, 0), TextFormatFlags.WordBreak)}
             Controls.Add(label)
             Dim bar As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .AutoSize = True, .WrapContents = True}
             For Each b In control.Buttons.Where(Function(x) x.Visible)
