@@ -109,7 +109,7 @@ Public Class CrmAppTests
     ''' </summary>
     <Fact>
     Public Sub SearchCH_OnlyBehindTheLicence_AnswerGivesNameAndAddress()
-        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SearchService.exe")
+        Dim exe = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "SearchService.exe")
         Using phonebook = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}""", exe)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Try
                 phonebook.StandardOutput.ReadLine()

@@ -25,7 +25,7 @@ Public Class CrmServerFixture
             "account; name=Muster GmbH; telephone1=+49 30 1234560",
             "contact; firstname=Bernd; lastname=Roth; telephone1=+49 30 1234567; parentcustomerid=Muster GmbH",
             "contact; firstname=Clara; lastname=Klein; mobilephone=+49 171 2223334"})
-        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CrmServer.exe")
+        Dim exe = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "CrmServer.exe")
         Dim args = String.Format("--port {0} --seed ""{1}""", port, seed)
         Dim onMono = Type.GetType("Mono.Runtime") IsNot Nothing
         server = Process.Start(New ProcessStartInfo(If(onMono, "mono", exe), If(onMono, """" & exe & """ ", "") & args) With {

@@ -122,8 +122,7 @@ Public Class NetworkConfigTests
         networkSettings.LoadConfig(dir)
         networkSettings.SaveConfig(dir)
 
-        ' The test assembly may run from a shadow copy; TordeZa.exe is taken from the build folder.
-        Dim start As New ProcessStartInfo("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TordeZa.exe")}""") With {.UseShellExecute = False}
+        Dim start As New ProcessStartInfo("mono", $"""{Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "TordeZa.exe")}""") With {.UseShellExecute = False}
         start.EnvironmentVariables("HOME") = home
         start.EnvironmentVariables("TMPDIR") = home
         start.EnvironmentVariables.Remove("XDG_DATA_HOME")

@@ -12,7 +12,7 @@ Public Class OpenScapeFixture
     Public ReadOnly Lines As New BlockingCollection(Of String)
 
     Public Sub New()
-        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OpenScape.exe")
+        Dim exe = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "OpenScape.exe")
         Dim onMono = Type.GetType("Mono.Runtime") IsNot Nothing
         server = Process.Start(New ProcessStartInfo(If(onMono, "mono", exe), If(onMono, """" & exe & """", "")) With {
                                .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
