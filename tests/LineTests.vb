@@ -122,4 +122,29 @@ Public Class LineTests
         End Try
     End Sub
 
+    ''' <summary>The box closing the call monitor's connection ends the monitor's reading, which then takes no more processor time.</summary>
+    <Fact>
+    Public Sub FritzBox_ConnectionClosedByTheBox_MonitorStopsReading()
+        Dim box As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 1012)
+        box.Start()
+        Dim monitor As New TK.FritzBox
+        ' Connected, the monitor saves its host into the configuration: the one on disk, not an earlier test's.
+        Common.Config = New dsConfig
+        Common.Config.LoadConfig()
+        Dim host = TK.FritzBox.Hostname
+        TK.FritzBox.Hostname = "127.0.0.1"
+        Try
+            monitor.Connect(False)
+            box.AcceptTcpClient().Close()
+            Threading.Thread.Sleep(500)
+            Dim cpu = Process.GetCurrentProcess().TotalProcessorTime
+            Threading.Thread.Sleep(2000)
+            Assert.True((Process.GetCurrentProcess().TotalProcessorTime - cpu).TotalSeconds < 1, "the monitor reads on at the end of the stream")
+        Finally
+            monitor.Disconnect()
+            box.Stop()
+            TK.FritzBox.Hostname = host
+        End Try
+    End Sub
+
 End Class

@@ -133,6 +133,8 @@ Public Class FritzBox
                                                                  Catch ex As Exception
                                                                      If Not ex.Message.Contains("WSACancelBlockingCall") AndAlso Not ex.Message.Contains("interrupted") Then AddError(Me, ex)
                                                                  End Try
+                                                                 ' Nothing: the box closed the connection; reading on would only spin.
+                                                                 If zeile Is Nothing Then Exit While
                                                                  If zeile.IsNotEmptyOrWhiteSpace Then
                                                                      Dim newCallState = False
                                                                      For Each callstate In ListOfCalls
