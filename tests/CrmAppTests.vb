@@ -53,6 +53,23 @@ Public Class CrmAppTests
                 Assert.True(DateTime.Now < deadline, "no phone call with the contact in the CRM")
                 Thread.Sleep(200)
             Loop
+
+            ' An unknown caller's new contact is that call's alone, not the earlier call's.
+            Dim unknown = New Worker().Add(New IWorkerItem.Settings With {.PhoneNumber = "0409999999", .PhoneNumberTAPI = "0409999999", .CreateContact = True})
+            unknown.FindContact(New CallInfo With {.Number = "0409999999"})
+            deadline = DateTime.Now.AddSeconds(60)
+            Do Until Guid.TryParse(unknown.ItemSettings.Contact.CRMID, Nothing)
+                Assert.True(DateTime.Now < deadline, "no contact made for the unknown caller")
+                For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) x.Visible AndAlso x.Name = "frmCrmContact").ToList()
+                    f.Invoke(Sub()
+                                 f.Controls("txtLastname").Text = "Neu"
+                                 CType(f.Controls("btnOK"), Windows.Forms.Button).PerformClick()
+                             End Sub)
+                Next
+                Thread.Sleep(200)
+            Loop
+            Thread.Sleep(500)
+            Assert.Equal(crmId, item.ItemSettings.Contact.CRMID)
         Finally
             RemoveHandler Worker.CrmWorker.IndexingCompleteEvent, onIndexed
             Common.flagCRM = False

@@ -257,7 +257,9 @@ Public Class Worker
             End Get
         End Property
         Private journalId As String
-
+        ' The shared CRM raises its completions to every item that used it: each item takes only
+        ' the completion it asked for.
+        Private awaitsContact, awaitsJournal As Boolean
 
         Public Property TaskCreated As Boolean
 #End Region
@@ -273,6 +275,7 @@ Public Class Worker
                 _lock_create_contact = True
                 Dim C As ContactItem = ItemSettings.Contact
                 If ItemSettings.WebSearchAdress.IsNotEmptyOrWhiteSpace Then C.TelephoneNumber = NumberHelper.Format_Nr("{0} {1}".FormatWith(C.AreaCode, C.TelephoneNumber), False)
+                awaitsContact = True
                 Crm.CreateContact(ItemSettings.Contact, True)
                 C = Nothing
             End If
@@ -285,6 +288,7 @@ Public Class Worker
             If Not _lock_create_journal Then
                 Dim Dura As Int32 = 0
                 If connected Then Dura = 1
+                awaitsJournal = True
                 Crm.SetPhonecallGUID(New CallData With {.Calldirection = ItemSettings.Out, .ContactGuid = ItemSettings.Contact.CRMID, .PhoneNumber = ItemSettings.PhoneNumber, .Subject = ItemSettings.GetSubjectJournal, .StartTime = ItemSettings.CallStart, .Duration = Dura})
                 _lock_create_journal = True
             End If
@@ -495,7 +499,8 @@ Public Class Worker
 
 #Region "Events"
         Private Sub crm_CreateContactComplete(ByVal contactGuid As String) Handles _Crm.CreateContactComplete
-
+            If Not awaitsContact Then Return
+            awaitsContact = False
             ItemSettings.Contact.CRMID = contactGuid
 
 
@@ -514,6 +519,8 @@ Public Class Worker
         End Sub
 
         Private Sub crm_SetPhoneCallGUIDComplete(ByVal phoneCallGUID As String) Handles _Crm.SetPhoneCallGUIDComplete
+            If Not awaitsJournal Then Return
+            awaitsJournal = False
             journalId = phoneCallGUID
 
             If ItemSettings.OpenJournal Then
