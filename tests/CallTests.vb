@@ -81,11 +81,64 @@ Public Class CallTests
                 frm.Config.AppConfigValues.InterneRufnummer = True
                 Assert.NotNull(frm.FindNumber(New CallInfo With {.Number = "23", .calltime = Date.Now}))
                 Assert.True(frmMain.LastCalls(0).Intern)
+                ' A one-digit number that no one has, outside the area code, is still looked up to its end.
+                frm.Config.AppConfigValues.Vorwahl = "030"
+                Assert.NotNull(frm.FindNumber(New CallInfo With {.Number = "5", .calltime = Date.Now}).ItemSettings.Contact)
+                ' The international form with its plus names the caller too.
+                Assert.NotNull(frm.FindNumber(New CallInfo With {.Number = "+49301234567", .calltime = Date.Now}))
+                Assert.Equal("Max Muster", frmMain.LastCalls(0).FullName)
             End Using
         Finally
             File.Delete(Common.FilePathContactsXMLLocal)
             Common.Contacts = Nothing
         End Try
+    End Sub
+
+    ''' <summary>With Elledex there, the call's task is handed to it, each value one argument (the subject and the date hold spaces).</summary>
+    <Fact>
+    Public Sub OITask_HandsTheCallToElledex_ValueByValue()
+        Dim dir = Path.Combine(Path.GetTempPath(), "oi-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Dim exe = Path.Combine(dir, "Elledex.sh")
+        File.WriteAllText(exe, "#!/bin/sh" & vbLf & "printf '%s\n' ""$@"" > """ & dir & "/args""" & vbLf)
+        Process.Start("chmod", "+x " & exe).WaitForExit()
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Elledex").SetValue("ExePath", exe)
+        Try
+            Using frm As New frmMain()
+                Dim item = frm.FindNumber(New CallInfo With {.Number = "0407777777", .Out = True, .calltime = Date.Now})
+                item.OpenOITask()
+                Dim deadline = Date.Now.AddSeconds(10)
+                Do Until File.Exists(Path.Combine(dir, "args")) OrElse Date.Now > deadline
+                    Thread.Sleep(100)
+                Loop
+                Thread.Sleep(200)
+                Dim args = File.ReadAllLines(Path.Combine(dir, "args"))
+                Assert.Contains("/subject:Ausgehender_Anruf - TordeZa", args)
+                Assert.Contains("/entrydate:" & item.ItemSettings.CallStart.ToString(), args)
+            End Using
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Elledex")
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    ''' <summary>The last calls window: "Layout zurücksetzen" leaves no saved layout, and a closed window refreshes no more.</summary>
+    <Fact>
+    Public Sub LastCalls_ResetLayoutLeavesNoSavedLayout_ClosedWindowStopsRefreshing()
+        Dim layout = Path.Combine(Common.FolderPathConfigLocal, "Layout", "Layout-LastCalls-Grid.xml")
+        Dim frm As New frmLastCalls()
+        frm.Show()
+        frm.Close()
+        Assert.True(File.Exists(layout))
+        Dim refresh = GetType(frmLastCalls).GetField("_refreshTimer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.False(CType(refresh.GetValue(frm), Windows.Forms.Timer).Enabled)
+
+        frm = New frmLastCalls()
+        frm.Show()
+        frm.RibbonStatusBar.Controls.OfType(Of Windows.Forms.ToolStrip)().Single().Items.Cast(Of Windows.Forms.ToolStripItem)().
+            Single(Function(i) i.Text = TordeZa.My.Resources.LanguageStrings.ResetLayout).PerformClick()
+        Assert.True(frm.IsDisposed)
+        Assert.False(File.Exists(layout))
     End Sub
 
 End Class

@@ -81,8 +81,8 @@ Public Class NumberHelper
             End If
 
             If tbl Is Nothing = True Then Return RetResults.ToArray
-            If Number.IndexOf("+") > 1 Then
-                Number = "00" & Number
+            If Number.IndexOf("+") = 0 Then
+                Number = "00" & Number.Substring(1)
             End If
             Dim c = 0
             If Common.Config.AppConfigValues.CompanySearch = True And Number.Length > 5 And Common.flagLic = True Then
@@ -168,7 +168,7 @@ Public Class NumberHelper
             Return FindNumber(OrgNumber.Substring(1))
         Else
             If RetResults.Count = 0 AndAlso Not Number.StartsWith(Vorwahl) Then
-                Return FindNumber(Vorwahl + OrgNumber.Substring(2))
+                Return FindNumber(Vorwahl + Mid(OrgNumber, 3))
             End If
             Return RetResults.Distinct.ToArray
         End If

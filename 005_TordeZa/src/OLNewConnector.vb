@@ -269,7 +269,7 @@ Partial Friend Class OLNew
                     ' folders without items. A path containing "}" or one of the listed words
                     ' never becomes an index folder.
                     If exclude.Match(folder.FolderPath.ToLower).Success = False AndAlso folder.Items.Count > 0 Then
-                        Dim exists As Boolean
+                        Dim exists As Boolean = False
                         ' check if folder is in config
                         For Each row In currproffolders
                             If row.EntryID = folder.EntryID AndAlso row.StoreID = folder.StoreID Then
@@ -486,6 +486,8 @@ Partial Friend Class OLNew
 
         Catch ex As Exception
             Logging.AddError("Rdo-GetDataFromRDOFolder", ex)
+            ' The caller advances the folder's index date only for a folder read whole.
+            Throw
         End Try
     End Sub
 
@@ -975,7 +977,7 @@ Partial Friend Class OLNew
                 Dim intcallid As String = itemsettings.IntCallID
                 Dim oiContactID As String = itemsettings.Contact.OIContactID
                 Dim numberc As String = itemsettings.PhoneNumber
-                Dim safs As String = String.Format("/safs /entrytype:call /entrydirection:{0} /subject:{1} /entrydate:{2} /entrysenton:{2} /entryrecievedate:{2}", intOut, subject, inserttime.ToString)
+                Dim safs As String = String.Format("/safs /entrytype:call /entrydirection:{0} /subject:{1} /entrydate:{2} /entrysenton:{2} /entryrecievedate:{2}", intOut, QuoteArgumentValue(subject), QuoteArgumentValue(inserttime.ToString))
                 ' A known contact ID is passed instead of the name, company and number fields.
                 If oiContactID IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(oiContactID) Then
                     safs += String.Format(" /contactid:{0}", QuoteArgumentValue(oiContactID))

@@ -412,6 +412,8 @@ Public Class frmLastCalls
     ''' This also removes the Typ filter set by the ribbon buttons.
     ''' </summary>
     Private Sub frmLastCalls_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' The closed form is refreshed no more; a new one starts its own timer.
+        refreshTimer.Dispose()
         GridColumnDuration.ClearFilter()
         GridColumnOut.ClearFilter()
         GridView1.ActiveFilter.Clear()
@@ -447,12 +449,13 @@ Public Class frmLastCalls
     End Sub
 
     ''' <summary>
-    ''' Deletes the saved grid layout file and closes the form, and any error is ignored.
+    ''' Closes the form, whose closing saves the layout, then deletes the saved grid layout file, so
+    ''' the next opening has the default layout; any error is ignored.
     ''' </summary>
     Private Sub btnResetLayout_ItemClick(sender As Object, e As ItemClickEventArgs) Handles btnResetLayout.ItemClick
         Try
-            File.Delete(layoutpathGrid)
             Me.Close()
+            File.Delete(layoutpathGrid)
         Catch : End Try
     End Sub
 
