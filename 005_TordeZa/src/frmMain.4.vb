@@ -491,10 +491,11 @@ Partial Class frmMain
     End Sub
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Logging is switched on just for this entry so the close reason is written even after
-        ' ApplicationExit turned it off. It stays off afterwards.
+        ' ApplicationExit turned it off. It then is as it was before.
+        Dim loggingWasDeactivated = DeactivateLogging
         DeactivateLogging = False
         AddLog(String.Format("Closing TordeZa ({0})", e.CloseReason), False)
-        DeactivateLogging = True
+        DeactivateLogging = loggingWasDeactivated
         ' A user closing the visible window only hides it and clears the simulated number, so the
         ' form stays alive.
         If e.CloseReason = CloseReason.UserClosing Then

@@ -18,6 +18,11 @@ Public Module Logging
     Private exceptionFilePath As String = $"{My.Resources.ConfigPath.FormatWith(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))}\{ExceptionFileName}"
     Private logFilePath As String = $"{My.Resources.ConfigPath.FormatWith(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))}\{LogFileName}"
     ''' <summary>
+    ''' Each task reads a file and writes it back whole, so one task at a time does: an entry of
+    ''' another task is not lost.
+    ''' </summary>
+    Private ReadOnly fileLock As New Object
+    ''' <summary>
     ''' Returns at once when logging is deactivated. Entries flagged debug-only are dropped unless
     ''' DebugLogging is on.
     ''' </summary>
@@ -43,15 +48,16 @@ Public Module Logging
                                           ' the last 5000 lines. Each entry adds 3 lines (header,
                                           ' text, blank), so a 5000-line file grows to 5003 and is
                                           ' cut back to its last 5000 on the next call.
-                                          Dim lstlines = ReadListOfStringsFromTXTFile(5000, logFilePath)
-                                          lstlines.Add($"{DateTime.Now.ToString} - v{Helper.GetVersion()}:{"-------------------------------------------------"}")
-                                          lstlines.Add(text)
-                                          lstlines.Add("")
-                                          WriteTXTFileFromListOfStrings(lstlines, logFilePath)
+                                          SyncLock fileLock
+                                              Dim lstlines = ReadListOfStringsFromTXTFile(5000, logFilePath)
+                                              lstlines.Add($"{DateTime.Now.ToString} - v{Helper.GetVersion()}:{"-------------------------------------------------"}")
+                                              lstlines.Add(text)
+                                              lstlines.Add("")
+                                              WriteTXTFileFromListOfStrings(lstlines, logFilePath)
+                                          End SyncLock
                                           save = False
                                       Catch ex As Exception
                                           save = True
-                                          Exit Do
                                       End Try
 
                                       If save Then
@@ -92,34 +98,36 @@ Public Module Logging
                                   Do
                                       'Eintrag speichern...
                                       Try
-                                          'ReadListOfStringsFromTXTFile
-                                          Dim lstlines As New List(Of String)()
-                                          ' If the read fails, the list stays empty and the file
-                                          ' is overwritten with this entry alone. Otherwise only
-                                          ' the last 1000 lines are kept.
-                                          Try
-                                              lstlines = ReadListOfStringsFromTXTFile(1000, exceptionFilePath)
-                                          Catch
-                                          End Try
-                                          lstlines.Add($"{DateTime.Now.ToString} - v{Helper.GetVersion()}:{"-------------------------------------------------"}")
-                                          Try
-                                              lstlines.Add(newException.Message)
-                                          Catch
-                                          End Try
-                                          If String.IsNullOrWhiteSpace(additionalTextForUserMSGOrLogging) = False Then
-                                              lstlines.Add("UserTXT: " & additionalTextForUserMSGOrLogging)
-                                          End If
-                                          Try
-                                              lstlines.Add("Stack:")
-                                              lstlines.Add(newException.StackTrace)
-                                          Catch
-                                          End Try
+                                          SyncLock fileLock
+                                              'ReadListOfStringsFromTXTFile
+                                              Dim lstlines As New List(Of String)()
+                                              ' If the read fails, the list stays empty and the file
+                                              ' is overwritten with this entry alone. Otherwise only
+                                              ' the last 1000 lines are kept.
+                                              Try
+                                                  lstlines = ReadListOfStringsFromTXTFile(1000, exceptionFilePath)
+                                              Catch
+                                              End Try
+                                              lstlines.Add($"{DateTime.Now.ToString} - v{Helper.GetVersion()}:{"-------------------------------------------------"}")
+                                              Try
+                                                  lstlines.Add(newException.Message)
+                                              Catch
+                                              End Try
+                                              If String.IsNullOrWhiteSpace(additionalTextForUserMSGOrLogging) = False Then
+                                                  lstlines.Add("UserTXT: " & additionalTextForUserMSGOrLogging)
+                                              End If
+                                              Try
+                                                  lstlines.Add("Stack:")
+                                                  lstlines.Add(newException.StackTrace)
+                                              Catch
+                                              End Try
 
-                                          lstlines.Add("")
-                                          ' The entry is written before any dialog, so it is on
-                                          ' disk even while a dialog is open or if showing it
-                                          ' fails.
-                                          WriteTXTFileFromListOfStrings(lstlines, exceptionFilePath)
+                                              lstlines.Add("")
+                                              ' The entry is written before any dialog, so it is on
+                                              ' disk even while a dialog is open or if showing it
+                                              ' fails.
+                                              WriteTXTFileFromListOfStrings(lstlines, exceptionFilePath)
+                                          End SyncLock
                                           'User Information vorhanden?
                                           If String.IsNullOrEmpty(CurrentPowerMode) = True OrElse CurrentPowerMode = "Resume" Then
                                               ' Messages are lower-cased before matching, so the
