@@ -241,10 +241,13 @@ Public Class NetworkConfig
             Dim userLocalIPs As New List(Of String)
             Logging.AddLog("Lese IP-Adressen ein ...")
             ' Each lookup waits at most 5 seconds and then carries on with whatever was read by
-            ' then. If no IP was read, only entries with a blank IP can match.
+            ' then. If no IP was read, only entries with a blank IP can match. A late lookup adds
+            ' under the list's lock, so the matching below reads it whole.
             Task.Factory.StartNew(Sub()
                                       For Each ip As IPAddress In Dns.GetHostAddresses(Dns.GetHostName)
-                                          userLocalIPs.Add(ip.ToString)
+                                          SyncLock userLocalIPs
+                                              userLocalIPs.Add(ip.ToString)
+                                          End SyncLock
                                       Next
                                   End Sub).Wait(5000)
             Logging.AddLog("IP-Adressen ({0}) eingelesen.".FormatWith(userLocalIPs.Count.ToString))
@@ -278,12 +281,14 @@ Public Class NetworkConfig
                 loginIsOK = False
 
                 If c.IP.IsNotEmptyOrWhiteSpace Then
-                    For Each ip As String In userLocalIPs
-                        If c.IP = ip Then
-                            ipIsOK = True
-                            Exit For
-                        End If
-                    Next
+                    SyncLock userLocalIPs
+                        For Each ip As String In userLocalIPs
+                            If c.IP = ip Then
+                                ipIsOK = True
+                                Exit For
+                            End If
+                        Next
+                    End SyncLock
                 Else
                     ipIsOK = True
                 End If

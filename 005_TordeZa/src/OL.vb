@@ -10,7 +10,7 @@ Public Class OL
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub New()
-        System.Threading.Thread.CurrentThread.SetApartmentState(Threading.ApartmentState.STA)
+        System.Threading.Thread.CurrentThread.TrySetApartmentState(Threading.ApartmentState.STA)
     End Sub
 
     ''' <summary>

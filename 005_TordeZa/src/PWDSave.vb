@@ -53,7 +53,6 @@ Public Class PWDSave
             Dim decryptor As System.Security.Cryptography.ICryptoTransform = cryptoAlgorithm.CreateDecryptor()
             Dim cryptStream As System.Security.Cryptography.CryptoStream = New CryptoStream(encstream, decryptor, CryptoStreamMode.Read)
             Dim cryptReader As StreamReader = New StreamReader(cryptStream)
-            cryptStream.FlushFinalBlock()
             Dim decryptedString As String = cryptReader.ReadLine()
             cryptReader.Close()
             cryptStream.Close()

@@ -988,7 +988,7 @@ Partial Class frmMain
         '
         'MonitorCheckEdit
         '
-        Me.MonitorCheckEdit.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.AppConfigBindingSource, My.Resources.LanguageStrings.FrmMain_Monitor, True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.MonitorCheckEdit.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.AppConfigBindingSource, "Monitor", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.MonitorCheckEdit.Location = New System.Drawing.Point(340, 75)
         Me.MonitorCheckEdit.Name = "MonitorCheckEdit"
         Me.MonitorCheckEdit.Properties.Caption = My.Resources.LanguageStrings.FrmMain_Monitor
@@ -1181,7 +1181,7 @@ Partial Class frmMain
         '
         'JournalCheckEdit
         '
-        Me.JournalCheckEdit.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.AppConfigBindingSource, My.Resources.LanguageStrings.FrmMain_Journal, True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.JournalCheckEdit.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.AppConfigBindingSource, "Journal", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.JournalCheckEdit.Location = New System.Drawing.Point(5, 49)
         Me.JournalCheckEdit.Name = "JournalCheckEdit"
         Me.JournalCheckEdit.Properties.Caption = My.Resources.LanguageStrings.FrmMain_JournalChckEdit_JournalCreate
