@@ -110,6 +110,22 @@ Public Class NetworkConfigTests
         Assert.All(users.Take(2), Sub(u) Guid.Parse(u.IDAD))
     End Sub
 
+    <Fact>
+    Public Sub Configurator_ImportCancelled_KeepsRowDeletedInGrid()
+        File.WriteAllLines(Path.Combine(dir, "TordeZaNetwork.txt"), {";PC2;bernd;Line 2;0", $";{Environment.MachineName};{Environment.UserName};Line 1;1"})
+        Directory.CreateDirectory(Path.GetDirectoryName(useLocalConfig))
+        File.WriteAllText(useLocalConfig, "")
+        NetworkConfig.NetworkConfigFilePath = Path.Combine(dir, "config.xml")
+
+        Using frm As New MainForm, answer As New Timer With {.Interval = 200, .Enabled = True}
+            AddHandler answer.Tick, Sub() Application.OpenForms.OfType(Of ADUserForm)().FirstOrDefault()?.Close()
+            Dim toolbar = frm.Controls.OfType(Of BindingNavigator)().Single()
+            toolbar.Items("BindingNavigatorDeleteItem").PerformClick()
+            toolbar.Items("ToolStripButton1").PerformClick()
+            Assert.Equal({Environment.UserName}, toolbar.BindingSource.Cast(Of Data.DataRowView)().Select(Function(r) CStr(r("UserName"))))
+        End Using
+    End Sub
+
     ''' <summary>TordeZa.exe, started by a network user who is no admin and has no licence, shows its notice and ends.</summary>
     <Fact>
     Public Sub Start_NetworkUserWithoutLicence_TordeZaEnds()

@@ -6,7 +6,7 @@ Public Class MainForm
 
     ''' <summary>
     ''' This array is the source LoadUsers rebuilds the grid from. Edits made in the grid live only
-    ''' in the DataTable, so rebuilding from this array replaces them.
+    ''' in the DataTable; the import reads them back into this array before it rebuilds the grid.
     ''' </summary>
     Dim users() As NetworkConfiguration
 
@@ -201,6 +201,13 @@ Public Class MainForm
 
     'Import Users from Active Directory
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
+        ValidateChildren()
+        ' An empty cell, such as in a freshly added row, gives Nothing, as it does in SaveConfig.
+        Dim cell = Function(dr As DataRow, column As String) If(IsDBNull(dr(column)), Nothing, dr(column))
+        users = (From dr As DataRow In CType(BindingSourceMain.DataSource, DataTable).Rows Select New NetworkConfiguration With {
+                 .IP = cell(dr, "IP"), .PCName = cell(dr, "PCName"), .UserName = cell(dr, "UserName"), .TapiLine = cell(dr, "TapiLine"),
+                 .Indexer = cell(dr, "Indexer"), .Admin = cell(dr, "Admin"), .IDAD = cell(dr, "IDAD"), .Extension = cell(dr, "Extension"),
+                 .DynamicContactFolders = cell(dr, "DynamicContactFolders")}).ToArray()
         Using frm As New ADUserForm
             If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 ' Only rows the user marked as Added in the dialog are merged.
