@@ -126,6 +126,18 @@ Public Class NetworkConfigTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub GetADUserList_AllUsers_MailAsGiven_IdFromDirectory()
+        Dim ad As New ActiveDirectory, login As NetworkCredential = Nothing
+        Using answer As New Timer With {.Interval = 200, .Enabled = True}
+            AddHandler answer.Tick, Sub() AnswerDialogs()
+            ad.GetADUserList(login)
+        End Using
+        Dim clara = ad.ADUserList.Single(Function(u) u.AccountName = "clara")
+        Assert.Equal("clara.klein@tordeza.test", clara.EMail)
+        Guid.Parse(clara.IDAD)
+    End Sub
+
     ''' <summary>TordeZa.exe, started by a network user who is no admin and has no licence, shows its notice and ends.</summary>
     <Fact>
     Public Sub Start_NetworkUserWithoutLicence_TordeZaEnds()

@@ -135,12 +135,14 @@ Public Class ActiveDirectory
                             Try
                                 .EMail = CType(result.Properties(EMail).Item(0), String)
                             Catch ex As Exception : End Try
-                            ' Here all proxyAddresses are appended after mail even when mail is
-                            ' set; each ends with CRLF.
+                            ' Proxy addresses are used only when mail is empty, as in a group's
+                            ' members; each ends with CRLF.
                             Try
-                                For Each prop In result.Properties(EMail2)
-                                    .EMail &= TryCast(prop, String) & vbCrLf
-                                Next
+                                If String.IsNullOrWhiteSpace(.EMail) Then
+                                    For Each prop In result.Properties(EMail2)
+                                        .EMail &= TryCast(prop, String) & vbCrLf
+                                    Next
+                                End If
                             Catch ex As Exception : End Try
 
                             'Faxnummer
@@ -163,10 +165,12 @@ Public Class ActiveDirectory
                             Try : .Mobil = CType(result.Properties(Mobile).Item(0), String) : Catch ex As Exception : End Try
                             'Accountname
                             Try : .AccountName = CType(result.Properties(Accountname).Item(0), String) : Catch ex As Exception : End Try
+                            'Displayname
+                            Try : .DisplayName = CType(result.Properties(Displayname).Item(0), String) : Catch ex As Exception : End Try
                             'Shortsign
                             Try : .ShortSign = CType(result.Properties(ShortSign).Item(0), String) : Catch ex As Exception : End Try
                             'MitarbeiterID (AD)
-                            Try : .IDAD = CType(result.Properties("Guid").Item(0), String) : Catch ex As Exception : End Try
+                            Try : .IDAD = result.GetDirectoryEntry.Guid.ToString : Catch ex As Exception : End Try
 
 
                             If Not (.DisplayName = Nothing) AndAlso Not String.IsNullOrWhiteSpace(.DisplayName) Then .Name = .DisplayName
@@ -280,7 +284,7 @@ Public Class ActiveDirectory
                 'E-Mail
                 Try
                     .EMail = CType(tmp.Properties(EMail).Item(0), String)
-                    ' Proxy addresses are used here only when mail is empty, unlike the full
+                    ' Proxy addresses are used here only when mail is empty, as in the full
                     ' listing.
                     If String.IsNullOrWhiteSpace(.EMail) Then
                         For Each prop In tmp.Properties(EMail2)
