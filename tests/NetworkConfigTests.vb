@@ -138,6 +138,19 @@ Public Class NetworkConfigTests
         Guid.Parse(clara.IDAD)
     End Sub
 
+    <Fact>
+    Public Sub SetAdUserShortSign_ClashOnShortSurname_TakesItWithCount()
+        Dim ad As New ActiveDirectory
+        For Each given In {"Jan", "Jana", "Jens"}
+            ad.ADUserList.Add(New ActiveDirectory.ADUser With {.Added = True, .Givenname = given, .Surname = "Li", .Name = given & " Li"})
+        Next
+        Using answer As New Timer With {.Interval = 200, .Enabled = True}
+            AddHandler answer.Tick, Sub() AnswerDialogs()
+            ad.SetAdUserShortSign()
+        End Using
+        Assert.Equal({"JL", "Li", "Li3"}, ad.ADUserList.Select(Function(u) u.ShortSign))
+    End Sub
+
     ''' <summary>TordeZa.exe, started by a network user who is no admin and has no licence, shows its notice and ends.</summary>
     <Fact>
     Public Sub Start_NetworkUserWithoutLicence_TordeZaEnds()

@@ -412,11 +412,11 @@ Public Class ActiveDirectory
                                 End If
                             Else
                                 ' The last non-empty word of Name decides: "Anna Berg" with count
-                                ' 2 gives "Be".
+                                ' 2 gives "Be"; a shorter word is taken whole with the count, "Li3".
                                 For Each item In adUser.Name.Split(" ")
                                     If item.Length > 0 Then
                                         If item.Length < count Then
-                                            shortsign = item.Substring(0, count) & count.ToString
+                                            shortsign = item & count.ToString
                                         Else
                                             shortsign = item.Substring(0, count)
                                         End If
