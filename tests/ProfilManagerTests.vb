@@ -1,7 +1,8 @@
 Imports ProfilManager = TordeZa.ProfilManager.ProfilManager
 
-''' <summary>003: the profile list and the profiles.ini rules, through ProfilManager itself.</summary>
-<Collection("ProfilManager")>
+''' <summary>003: the profile list and the profiles.ini rules, through ProfilManager itself. In TordeZa's
+''' collection, so the name box of a new profile doesn't run beside TordeZa's forms.</summary>
+<Collection("TordeZa")>
 Public Class ProfilManagerTests
     Implements IDisposable
 
@@ -49,6 +50,35 @@ Public Class ProfilManagerTests
         Assert.Equal("<home changed/>", File.ReadAllText(Path.Combine(ProfilManager.folderPathProfiles, "config-Home.xml")))
         Assert.Equal("<standard/>", File.ReadAllText(ProfilManager.pathConfig))
         Assert.Equal("Standard", ProfilManager.GetCurrentProfile())
+    End Sub
+
+    <Fact>
+    Public Sub AddNewProfil_MakesTheNewProfileActive_SoTheNextUseKeepsTheProfileBefore()
+        Directory.CreateDirectory(ProfilManager.folderPathProfiles)
+        File.WriteAllText(ProfilManager.pathConfigBasic, "<standard/>")
+        File.WriteAllText(ProfilManager.pathConfig, "<home changed/>")
+        ProfilManager.SetCurrentProfile("Home")
+        ' Answers the name box with "Office".
+        Task.Run(Sub()
+                     For i = 1 To 300
+                         Dim box = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Controls.OfType(Of Windows.Forms.TextBox)().Any())
+                         If box IsNot Nothing Then
+                             box.Invoke(Sub()
+                                            box.Controls.OfType(Of Windows.Forms.TextBox)().First().Text = "Office"
+                                            box.AcceptButton.PerformClick()
+                                        End Sub)
+                             Return
+                         End If
+                         Threading.Thread.Sleep(100)
+                     Next
+                 End Sub)
+
+        ProfilManager.AddNewProfil()
+        ProfilManager.GetProfiles()
+
+        Assert.Equal("Office", ProfilManager.GetCurrentProfile())
+        Assert.Equal("<home changed/>", File.ReadAllText(Path.Combine(ProfilManager.folderPathProfiles, "config-Home.xml")))
+        Assert.Equal("<standard/>", File.ReadAllText(Path.Combine(ProfilManager.folderPathProfiles, "config-Office.xml")))
     End Sub
 
     <Fact>

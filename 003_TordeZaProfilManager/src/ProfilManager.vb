@@ -71,9 +71,10 @@ Public Class ProfilManager
             ' Cancelling the InputBox returns an empty string, which leaves every file untouched.
             If Not String.IsNullOrWhiteSpace(retName) Then
                 ' A new profile always starts from the Standard settings, and the active
-                ' config.xml is replaced by them too.
+                ' config.xml is replaced by them too, so the new profile becomes the active one.
                 File.Copy(pathConfigBasic, pathConfig, True) 'Replace
                 File.Copy(pathConfig, String.Format("{0}\config-{1}.xml", folderPathProfiles, retName), True) 'Replace
+                SetCurrentProfile(retName)
             End If
 
         Catch ex As Exception
