@@ -53,6 +53,23 @@ Public Class ProfilManagerTests
     End Sub
 
     <Fact>
+    Public Sub SelectProfileAndStart_WaitsForTheKillTool_BeforeSavingAndReplacingConfig()
+        Directory.CreateDirectory(ProfilManager.folderPathProfiles)
+        File.WriteAllText(ProfilManager.pathConfigBasic, "<standard/>")
+        File.WriteAllText(ProfilManager.pathConfig, "<home/>")
+        ProfilManager.SetCurrentProfile("Home")
+        ' The phone writes its settings until the kill tool, which takes its time, has ended it.
+        ProfilManager.pathPhoneKill = Path.Combine(dir, "kill.sh")
+        File.WriteAllText(ProfilManager.pathPhoneKill, "#!/bin/sh" & vbLf & "sleep 0.5; printf '<home changed/>' > '" & ProfilManager.pathConfig & "'" & vbLf)
+        Process.Start("chmod", "+x " & ProfilManager.pathPhoneKill).WaitForExit()
+
+        Assert.True(ProfilManager.SelectProfileAndStart("Standard"))
+
+        Assert.Equal("<home changed/>", File.ReadAllText(Path.Combine(ProfilManager.folderPathProfiles, "config-Home.xml")))
+        Assert.Equal("<standard/>", File.ReadAllText(ProfilManager.pathConfig))
+    End Sub
+
+    <Fact>
     Public Sub AddNewProfil_MakesTheNewProfileActive_SoTheNextUseKeepsTheProfileBefore()
         Directory.CreateDirectory(ProfilManager.folderPathProfiles)
         File.WriteAllText(ProfilManager.pathConfigBasic, "<standard/>")

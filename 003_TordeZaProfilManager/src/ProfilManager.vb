@@ -159,9 +159,9 @@ Public Class ProfilManager
     Private Shared Sub CheckEnvironment()
         Try
             If IO.File.Exists(pathPhoneKill) AndAlso IO.File.Exists(ProfilManager.pathPhone) Then
-                ' Process.Start returns without waiting, so the kill tool may still be running
+                ' Waits for the kill tool, so the phone has ended and writes no more to config.xml
                 ' when the next steps execute.
-                Process.Start(pathPhoneKill)
+                Process.Start(pathPhoneKill).WaitForExit()
             Else
                 MsgBox("TordeZa wurde nicht korrekt installiert, Bitte installieren Sie TordeZa erneut." & vbNewLine & vbNewLine & "Das Programm wird nun beendet")
                 ExitApp()
