@@ -122,4 +122,21 @@ Public Class ProfilManagerTests
         Assert.Equal({"HOME"}, config.Keys.ToArray())
     End Sub
 
+    <Fact>
+    Public Sub RunAutoProfil_NoGatewayMatches_StartsTheNetAllProfile()
+        Directory.CreateDirectory(ProfilManager.folderPathProfiles)
+        File.WriteAllText(ProfilManager.pathConfigBasic, "<standard/>")
+        File.WriteAllText(ProfilManager.pathConfig, "<standard/>")
+        File.WriteAllText(Path.Combine(ProfilManager.folderPathProfiles, "config-Office.xml"), "<office/>")
+        File.WriteAllLines(Path.Combine(ProfilManager.folderPathProfiles, "profiles.ini"), {"Home;NET-eth9,10.0.0.1", "Office;NET-ALL"})
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\TordeZa").SetValue("AutoSelection", True)
+        Try
+            Assert.True(ProfilManager.AutoSelection.RunAutoProfil())
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\TordeZa").SetValue("AutoSelection", False)
+        End Try
+
+        Assert.Equal("<office/>", File.ReadAllText(ProfilManager.pathConfig))
+    End Sub
+
 End Class

@@ -280,7 +280,7 @@ Public Class ProfilManager
                             End If
                         End If
                     Next
-                    If (selectedProfile Is Nothing OrElse String.IsNullOrWhiteSpace(selectedProfile)) Then profileData.TryGetValue("NET-ALL", selectedProfile)
+                    If (selectedProfile Is Nothing OrElse String.IsNullOrWhiteSpace(selectedProfile)) Then selectedProfile = profileData.FirstOrDefault(Function(p) p.Value.ToString = "NET-ALL").Key
                     If selectedProfile IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(selectedProfile) Then
                         If Not ProfilManager.SelectProfileAndStart(selectedProfile) Then
                             MsgBox("Es ist ein Fehler aufgetreten.")
