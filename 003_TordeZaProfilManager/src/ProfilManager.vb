@@ -265,7 +265,7 @@ Public Class ProfilManager
                         If kvp.Value.ToString.StartsWith("NET") Then
                             Dim networkInterfaceName As String = kvp.Value.ToString.Substring(4).Split(",")(0)
                             If networkInterfaceName <> "ALL" Then
-                                Dim networkInterfaceIP As String = kvp.Value.ToString.Substring(4).Split(",")(1)
+                                Dim networkInterfaceIP As String = kvp.Value.ToString.Substring(4).Split(",").ElementAtOrDefault(1)
                                 For Each nic As System.Net.NetworkInformation.NetworkInterface In System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
                                     If nic.Name.ToLower = networkInterfaceName.ToLower Then
                                         ' Only the first gateway address of the interface is
