@@ -16,6 +16,28 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub GetNewVersionString_InternalChannel_ReadsTheInternalText()
+        Dim pub = Path.GetTempFileName(), int = Path.GetTempFileName(), urls = {Update.URLUpdateTXTNew, Update.URLUpdateTXT, Update.URLUpdateSetup}
+        File.WriteAllText(pub, "Version 6.3.0.0 - Stand: 01.12.2026")
+        File.WriteAllText(int, "Version 6.2.5.0 - Stand: 02.12.2026")
+        Update.URLUpdateTXTNew = New Uri(pub).AbsoluteUri
+        Update.URLUpdateTXTInt = New Uri(int).AbsoluteUri
+        Update.UpdateTXT = Nothing
+        Using key = Registry.CurrentUser.CreateSubKey("Software\Pelnenix Software\TordeZa")
+            key.SetValue("AutoUpdateIntern", 1)
+            Try
+                Update.CheckURLSinReg()
+                Assert.Equal("6.2.5.0", Update.GetNewVersionString("6"))
+            Finally
+                key.DeleteValue("AutoUpdateIntern")
+                Update.URLUpdateTXTNew = urls(0) : Update.URLUpdateTXT = urls(1) : Update.URLUpdateSetup = urls(2)
+                Update.InterneVersion = False
+                File.Delete(pub) : File.Delete(int)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CheckIfIsNewerVersion_OnlyAHigherVersion_OrAnUnreadableOne_OrNoVersionsCheck()
         Assert.True(Update.CheckIfIsNewerVersion("6.2.1.0", "6.2.0.0"))
         Assert.True(Update.CheckIfIsNewerVersion("6.3", "6.2.0.0"))

@@ -66,7 +66,7 @@ Public Class Update
     End Sub
 
     Friend Shared Function GetNewVersionString(minorVersion As String, Optional withDate As Boolean = False) As String
-        If String.IsNullOrWhiteSpace(UpdateTXT) Then UpdateTXT = GetContentFromURLUpdateTXTNew()
+        If Not InterneVersion AndAlso String.IsNullOrWhiteSpace(UpdateTXT) Then UpdateTXT = GetContentFromURLUpdateTXTNew()
         If String.IsNullOrWhiteSpace(UpdateTXT) Then UpdateTXT = GetContentFromURLUpdateTXT()
         Try
             If Not String.IsNullOrWhiteSpace(UpdateTXT) Then
