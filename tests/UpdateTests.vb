@@ -38,13 +38,13 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
-    Public Sub CheckIfIsNewerVersion_OnlyAHigherVersion_OrAnUnreadableOne_OrNoVersionsCheck()
+    Public Sub CheckIfIsNewerVersion_OnlyAHigherVersion_OrNoVersionsCheck()
         Assert.True(Update.CheckIfIsNewerVersion("6.2.1.0", "6.2.0.0"))
         Assert.True(Update.CheckIfIsNewerVersion("6.3", "6.2.0.0"))
         Assert.False(Update.CheckIfIsNewerVersion("6.2.0.0", "6.2.0.0"))
         Assert.False(Update.CheckIfIsNewerVersion("6.1.9.0", "6.2.0.0"))
         Assert.False(Update.CheckIfIsNewerVersion("", "6.2.0.0"))
-        Assert.True(Update.CheckIfIsNewerVersion("6.x", "6.2.0.0"))
+        Assert.False(Update.CheckIfIsNewerVersion("6.2.0.0.", "6.2.0.0"))
 
         Using key = Registry.CurrentUser.CreateSubKey("Software\Pelnenix Software\TordeZa")
             key.SetValue("NoVersionsCheck", 1)

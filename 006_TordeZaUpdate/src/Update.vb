@@ -192,6 +192,7 @@ Public Class Update
             If newVersionString = oldVersionString Then Return False
 
         Catch
+            Return False
         End Try
         Return True
     End Function
