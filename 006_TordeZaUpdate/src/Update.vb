@@ -102,7 +102,7 @@ Public Class Update
                 Dim proxyWebstring As String = ""
                 ' Try with proxy
                 Try
-                    proxyWebstring = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Internet Settings", "ProxyServer", Microsoft.Win32.RegistryValueKind.String)
+                    proxyWebstring = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Internet Settings", "ProxyServer", "")
                 Catch ex2 As Exception
 
                 End Try
@@ -146,7 +146,7 @@ Public Class Update
                 Dim proxyWebstring As String = ""
                 ' Try with proxy
                 Try
-                    proxyWebstring = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Internet Settings", "ProxyServer", Microsoft.Win32.RegistryValueKind.String)
+                    proxyWebstring = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Internet Settings", "ProxyServer", "")
                 Catch ex2 As Exception
 
                 End Try
