@@ -174,4 +174,72 @@ Public Class CrmTests
             File.Delete(config)
         End Try
     End Sub
+
+    ''' <summary>Runs a test with BackgroundWorker reporting on the thread pool, and drops its ServerConnection configuration.</summary>
+    Private Sub OnThreadPool(test As Action)
+        Dim previous = SynchronizationContext.Current
+        SynchronizationContext.SetSynchronizationContext(Nothing)
+        Try
+            test()
+        Finally
+            SynchronizationContext.SetSynchronizationContext(previous)
+            Environment.SetEnvironmentVariable("CRM_SERVERCONNECTION", Nothing)
+            File.Delete(config)
+        End Try
+    End Sub
+
+    Private Function Connect(tasks As CrmTasks) As Events
+        Dim events As New Events(tasks)
+        tasks.CRMConnect()
+        events.WaitFor("Connected")
+        Return events
+    End Function
+
+    ''' <summary>The fields of the record with this id in the CRM's store.</summary>
+    Private Function Record(id As String) As String()
+        Return crm.Dump().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Single(Function(l) l.Contains(" " & id & " |")).Split({" | "}, StringSplitOptions.None)
+    End Function
+
+    ''' <summary>Loading the contacts reports the count of each row as it is indexed.</summary>
+    <Fact>
+    Public Sub GetAllContacts_ReportsProgress()
+        OnThreadPool(Sub()
+                         Dim tasks = NewTasks("crm3", "geheim")
+                         Dim events = Connect(tasks)
+                         Dim reported = 0
+                         AddHandler tasks.CurrentNumberAllConntacts, Sub(n) Interlocked.Increment(reported)
+                         tasks.GetAllContacts()
+                         Dim table = CType(events.WaitFor("AllContactsComplete"), DataTable)
+                         Assert.True(SpinWait.SpinUntil(Function() reported = table.Rows.Count, 10000), "progress reports: " & reported)
+                     End Sub)
+    End Sub
+
+    ''' <summary>Two phone calls started one right after the other are both created, each with its own data.</summary>
+    <Fact>
+    Public Sub SetPhonecallGUID_TwoAtOnce_BothCreated()
+        OnThreadPool(Sub()
+                         Dim tasks = NewTasks("crm3", "geheim")
+                         Dim events = Connect(tasks)
+                         For Each subject In {"Anruf eins", "Anruf zwei"}
+                             tasks.SetPhonecallGUID(New CallData With {.Subject = subject, .PhoneNumber = "+49 30 5552"})
+                         Next
+                         Dim subjects = {events.WaitFor("SetPhoneCallGUIDComplete"), events.WaitFor("SetPhoneCallGUIDComplete")}.
+                             Select(Function(id) Record(CStr(id)).Single(Function(f) f.StartsWith("subject="))).OrderBy(Function(f) f)
+                         Assert.Equal({"subject=Anruf eins", "subject=Anruf zwei"}, subjects)
+                     End Sub)
+    End Sub
+
+    ''' <summary>With the server gone after the connect, loading the contacts or creating one reports AuthentificationError.</summary>
+    <Theory, InlineData("contacts"), InlineData("contact")>
+    Public Sub ServerGone_JobReportsAuthentificationError(job As String)
+        OnThreadPool(Sub()
+                         Dim tasks As CrmTasks, events As Events
+                         Using gone As New CrmServerFixture()
+                             tasks = New CrmTasks(gone.Url, "", "anna", "geheim", "", False)
+                             events = Connect(tasks)
+                         End Using
+                         If job = "contacts" Then tasks.GetAllContacts() Else tasks.CreateContact(New ContactItem With {.FullName = "Eva Neu"})
+                         events.WaitFor("AuthentificationError")
+                     End Sub)
+    End Sub
 End Class

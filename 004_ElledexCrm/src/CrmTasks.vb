@@ -199,7 +199,7 @@ Public Class CrmTasks
     Public Sub GetAllContacts()
         Try
             If Not authentificationErrorIntern Then
-                Me.GetAllContactsAsync = New BackgroundWorker
+                Me.GetAllContactsAsync = New BackgroundWorker With {.WorkerReportsProgress = True}
                 Me.GetAllContactsAsync.RunWorkerAsync()
             Else
                 RaiseEvent AuthentificationError()
@@ -251,26 +251,24 @@ Public Class CrmTasks
     ''' </summary>
     ''' <remarks></remarks>
     Private _phonecallguid As String
-    Private _duration As Int32
     ''' <summary>
-    ''' Arguments are parked in these fields and read by the worker when it runs. Each kind of
-    ''' operation has only one set of slots, and the duration and contact jobs share _phonecallguid.
+    ''' The contact job's arguments are parked in these fields and read by the worker when it runs.
+    ''' The phone-call jobs hand theirs to their worker in RunWorkerAsync.
     ''' </summary>
-    Private _callData As CallData
     Private _contact As ContactItem
-    Private _contactguid As String
     Private _showContactForm As Boolean
-    Private WithEvents SetPhonecallGUIDAsync As BackgroundWorker
+    Private SetPhonecallGUIDAsync As BackgroundWorker
     Private Delegate Function SetPhonecallGUIDDelegate(callData As CallData) As String
 
     Public Sub SetPhonecallGUID(callData As CallData)
         If Not authentificationErrorIntern Then
-            _callData = callData
             Try
-                ' A new worker replaces the previous one in the WithEvents field. Only the newest
-                ' worker's events are handled.
+                ' Each call gets a worker of its own, whose events stay handled while a later call
+                ' starts the next one.
                 Me.SetPhonecallGUIDAsync = New BackgroundWorker
-                Me.SetPhonecallGUIDAsync.RunWorkerAsync()
+                AddHandler Me.SetPhonecallGUIDAsync.DoWork, AddressOf SetPhonecallGUIDAsync_DoWork
+                AddHandler Me.SetPhonecallGUIDAsync.RunWorkerCompleted, AddressOf SetPhonecallGUIDAsync_RunWorkerCompleted
+                Me.SetPhonecallGUIDAsync.RunWorkerAsync(callData)
             Catch
             End Try
         Else
@@ -286,11 +284,9 @@ Public Class CrmTasks
     Private Delegate Sub SetPhonecallDurationDelegate(phonecallguid As String, duration As Int32)
     Public Sub SetPhonecallDuration(phonecallguid As String, duration As Int32)
         If Not authentificationErrorIntern Then
-            _phonecallguid = phonecallguid
-            _duration = duration
             Try
                 Me.SetPhonecallDurationAsync = New BackgroundWorker
-                Me.SetPhonecallDurationAsync.RunWorkerAsync()
+                Me.SetPhonecallDurationAsync.RunWorkerAsync({phonecallguid, duration})
             Catch
             End Try
         Else
@@ -306,11 +302,9 @@ Public Class CrmTasks
 
     Public Sub SetPhonecallContact(phonecallguid As String, contactguid As String)
         If Not authentificationErrorIntern Then
-            _phonecallguid = phonecallguid
-            _contactguid = contactguid
             Try
                 Me.SetPhonecallContactAsync = New BackgroundWorker
-                Me.SetPhonecallContactAsync.RunWorkerAsync()
+                Me.SetPhonecallContactAsync.RunWorkerAsync({phonecallguid, contactguid})
             Catch
             End Try
         Else
@@ -319,30 +313,35 @@ Public Class CrmTasks
     End Sub
 
 
-    Private Sub SetPhonecallGUIDAsync_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SetPhonecallGUIDAsync.DoWork
+    Private Sub SetPhonecallGUIDAsync_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         ' flagCRM4 is checked before flagCRM6. When neither is set, the call goes to V3. The same
         ' order is used in every DoWork handler.
         If flagCRM4 Then
-            e.Result = _crmV4.CreatePhoneCall(_callData)
+            e.Result = _crmV4.CreatePhoneCall(e.Argument)
         ElseIf flagCRM6 Then
-            e.Result = _crmV6.CreatePhoneCall(_callData)
+            e.Result = _crmV6.CreatePhoneCall(e.Argument)
         Else
-            e.Result = _crmV3.CreatePhoneCall(_callData)
+            e.Result = _crmV3.CreatePhoneCall(e.Argument)
         End If
 
     End Sub
 
-    Private Sub SetPhonecallGUIDAsync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles SetPhonecallGUIDAsync.RunWorkerCompleted
-        RaiseEvent SetPhoneCallGUIDComplete(CStr(e.Result))
+    Private Sub SetPhonecallGUIDAsync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        ' A failed worker has no result to read; its error is reported as AuthentificationError.
+        If e.Error IsNot Nothing Then
+            RaiseEvent AuthentificationError()
+        Else
+            RaiseEvent SetPhoneCallGUIDComplete(CStr(e.Result))
+        End If
     End Sub
 
     Private Sub SetPhonecallDurationAsync_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SetPhonecallDurationAsync.DoWork
         If flagCRM4 Then
-            _crmV4.SetPhoneCallDuration(_phonecallguid, _duration)
+            _crmV4.SetPhoneCallDuration(e.Argument(0), e.Argument(1))
         ElseIf flagCRM6 Then
-            _crmV6.SetPhoneCallDuration(_phonecallguid, _duration)
+            _crmV6.SetPhoneCallDuration(e.Argument(0), e.Argument(1))
         Else
-            _crmV3.SetPhoneCallDuration(_phonecallguid, _duration)
+            _crmV3.SetPhoneCallDuration(e.Argument(0), e.Argument(1))
         End If
     End Sub
 
@@ -352,11 +351,11 @@ Public Class CrmTasks
 
     Private Sub SetPhonecallContactAsync_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SetPhonecallContactAsync.DoWork
         If flagCRM4 Then
-            _crmV4.SetPhoneCallContact(_phonecallguid, _contactguid)
+            _crmV4.SetPhoneCallContact(e.Argument(0), e.Argument(1))
         ElseIf flagCRM6 Then
-            _crmV6.SetPhoneCallContact(_phonecallguid, _contactguid)
+            _crmV6.SetPhoneCallContact(e.Argument(0), e.Argument(1))
         Else
-            _crmV3.SetPhoneCallContact(_phonecallguid, _contactguid)
+            _crmV3.SetPhoneCallContact(e.Argument(0), e.Argument(1))
         End If
     End Sub
 
@@ -390,7 +389,11 @@ Public Class CrmTasks
     End Sub
 
     Private Sub CreateContactAsync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles CreateContactAsync.RunWorkerCompleted
-        RaiseEvent CreateContactComplete(CStr(e.Result))
+        If e.Error IsNot Nothing Then
+            RaiseEvent AuthentificationError()
+        Else
+            RaiseEvent CreateContactComplete(CStr(e.Result))
+        End If
     End Sub
 
 
@@ -420,7 +423,11 @@ Public Class CrmTasks
     End Sub
 
     Private Sub GetAllContactsAsync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles GetAllContactsAsync.RunWorkerCompleted
-        RaiseEvent AllContactsComplete(CType(e.Result, DataTable))
+        If e.Error IsNot Nothing Then
+            RaiseEvent AuthentificationError()
+        Else
+            RaiseEvent AllContactsComplete(CType(e.Result, DataTable))
+        End If
     End Sub
 
     Private WithEvents CRMConnectAsync As System.ComponentModel.BackgroundWorker
@@ -477,10 +484,11 @@ Public Class CrmTasks
 
     Private Sub CRMConnectAsync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles CRMConnectAsync.RunWorkerCompleted
         Try
-            ' On failure, Result holds the Boolean False and AuthentificationError fires. On
-            ' success it holds text, and comparing text to False can throw a cast error. The empty
-            ' Catch swallows that error, so the code falls through to Connected.
-            If e.Result = False Then
+            ' A worker that threw has no Result, and a failed login leaves the Boolean False in it;
+            ' both fire AuthentificationError. On success Result holds text, and comparing text to
+            ' False can throw a cast error. The empty Catch swallows that error, so the code falls
+            ' through to Connected.
+            If e.Error IsNot Nothing OrElse e.Result = False Then
                 RaiseEvent AuthentificationError()
                 Exit Sub
             End If
