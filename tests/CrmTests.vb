@@ -200,6 +200,30 @@ Public Class CrmTests
         Return crm.Dump().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Single(Function(l) l.Contains(" " & id & " |")).Split({" | "}, StringSplitOptions.None)
     End Function
 
+    ''' <summary>The newer SDK path connects to the server and organisation it is given (005's CRM path),
+    ''' taking only the login from ServerConnection's configuration.</summary>
+    <Fact>
+    Public Sub SdkPath_ConnectsToTheGivenServer()
+        OnThreadPool(Sub()
+                         File.WriteAllLines(config, {"Server=http://127.0.0.1:1", "Organization=Muster", "User=anna", "Password=geheim"})
+                         Environment.SetEnvironmentVariable("CRM_SERVERCONNECTION", config)
+                         Connect(New CrmTasks(crm.Url, "", "Muster", False))
+                     End Sub)
+    End Sub
+
+    ''' <summary>The alternate login, cancelled, is not a connection.</summary>
+    <Fact>
+    Public Sub AlternateLogin_Cancelled_ReportsAuthentificationError()
+        OnThreadPool(Sub()
+                         Dim tasks = NewTasks("crm3", "geheim")
+                         tasks.AlternateMethod = True
+                         Dim events As New Events(tasks)
+                         tasks.CRMConnect()
+                         events.WaitFor("AuthentificationError")
+                         Assert.Equal(1, events.LoginDialogs)
+                     End Sub)
+    End Sub
+
     ''' <summary>Loading the contacts reports the count of each row as it is indexed.</summary>
     <Fact>
     Public Sub GetAllContacts_ReportsProgress()

@@ -33,6 +33,10 @@ Public Class CRMV6
             Dim serverConfig As ServerConnection.Configuration
             Dim conn As New ServerConnection
             serverConfig = conn.GetServerConfiguration()
+            ' A given server and organisation name the organization service, and a given user its
+            ' login; the configuration supplies what is not given.
+            If Not String.IsNullOrEmpty(server) Then serverConfig.OrganizationUri = New Uri(String.Format("{0}/{1}/XRMServices/2011/Organization.svc", server.TrimEnd("/"c), organisation))
+            If Not String.IsNullOrEmpty(user) Then serverConfig.Credentials.Windows.ClientCredential = New Net.NetworkCredential(user, pass)
 
             CRMService = ServerConnection.GetOrganizationProxy(serverConfig)
             ' Proxy types make RetrieveMultiple return Account, Contact and PhoneCall instances.
@@ -41,14 +45,14 @@ Public Class CRMV6
             Dim proxy = TryCast(CRMService, Client.OrganizationServiceProxy)
             If proxy IsNot Nothing Then proxy.EnableProxyTypes()
             ' This is the first request sent with the proxy. If it fails, the function returns
-            ' False and UserID keeps its previous value.
+            ' False, UserID keeps its previous value and the proxy is dropped.
             Dim resp = CRMService.Execute(New WhoAmIRequest)
             Dim aResp = CType(resp, WhoAmIResponse)
             UserID = aResp.UserId.ToString
 
             Return True
         Catch ex As Exception
-
+            CRMService = Nothing
         End Try
         Return False
 

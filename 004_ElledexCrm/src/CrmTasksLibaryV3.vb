@@ -69,6 +69,7 @@ Friend Class CrmTasksLibaryV3
         m_User = user
         m_Pass = pass
         m_Domain = domain
+        m_Userid = Nothing
 
         If alternateMethod Then
             CreateService3ObjSolriria()
@@ -157,11 +158,12 @@ Friend Class CrmTasksLibaryV3
         Try
             Dim loginDlg As New frmLogin
             ' This method always asks for credentials first. Cancel leaves without raising
-            ' AuthentificationError.
+            ' AuthentificationError; the error flag makes ConnectCrmWebserivce return False.
             If loginDlg.ShowDialog() = DialogResult.OK Then
                 m_User = loginDlg.txtUser.Text
                 m_Pass = loginDlg.txtPasswort.Text
             Else
+                errorAuthenthification = True
                 Exit Sub
             End If
 
@@ -181,6 +183,7 @@ Friend Class CrmTasksLibaryV3
             ' The inner exception message is appended on separate lines only when one exists.
             If ex.InnerException IsNot Nothing Then msgText = msgText & vbLf & vbLf & "Details:" & vbLf & ex.InnerException.Message
             MsgBox(msgText)
+            errorAuthenthification = True
             RaiseEvent AuthentificationError()
         End Try
 

@@ -43,8 +43,7 @@ Friend Class CrmTasksLibaryV4
 
     ''' <summary>
     ''' The arguments are stored before either connect routine runs, because both read only the
-    ''' fields. The alternate method never sets errorAuthenthification; it reports failure through
-    ''' AuthentificationError.
+    ''' fields. The alternate method also reports failure through AuthentificationError.
     ''' </summary>
     Friend Function ConnectCrm4Webserivce(server As String, user As String, pass As String, domain As String, organisation As String, spla As Boolean, alternateMethod As Boolean) As Boolean
         m_Server = server
@@ -52,6 +51,7 @@ Friend Class CrmTasksLibaryV4
         m_Pass = pass
         m_Domain = domain
         m_Organisation = organisation
+        m_Userid = Nothing
 
         If alternateMethod Then
             CreateService4ObjSolriria(spla)
@@ -191,6 +191,7 @@ Friend Class CrmTasksLibaryV4
                 m_User = frmL.txtUser.Text
                 m_Pass = frmL.txtPasswort.Text
             Else
+                errorAuthenthification = True
                 Return
             End If
 
@@ -238,6 +239,7 @@ Friend Class CrmTasksLibaryV4
                 Message += vbLf & vbLf & "Details:" & vbLf & ex.InnerException.Message
             End If
             MsgBox(Message)
+            errorAuthenthification = True
             RaiseEvent AuthentificationError()
         End Try
     End Sub
