@@ -62,7 +62,8 @@ Public Class CrmTests
     End Sub
 
     ''' <summary>Records the events of one CrmTasks. While waiting it answers the dialogs: frmLogin (asked
-    ''' again after a refused login) with Abbruch, frmCrmContact with the name in ContactName and OK.</summary>
+    ''' again after a refused login) with Abbruch, frmCrmContact with the name in ContactName (Nothing: as it
+    ''' stands) and OK.</summary>
     Private Class Events
         Private ReadOnly queue As New BlockingCollection(Of KeyValuePair(Of String, Object))
         Public LoginDialogs As Integer
@@ -92,8 +93,10 @@ Public Class CrmTests
                             f.Invoke(Sub() f.DialogResult = DialogResult.Abort)
                         ElseIf f.Name = "frmCrmContact" Then
                             f.Invoke(Sub()
-                                         f.Controls("txtFirstname").Text = ContactName(0)
-                                         f.Controls("txtLastname").Text = ContactName(1)
+                                         If ContactName IsNot Nothing Then
+                                             f.Controls("txtFirstname").Text = ContactName(0)
+                                             f.Controls("txtLastname").Text = ContactName(1)
+                                         End If
                                          CType(f.Controls("btnOK"), Button).PerformClick()
                                      End Sub)
                         End If
@@ -235,6 +238,20 @@ Public Class CrmTests
                          tasks.GetAllContacts()
                          Dim table = CType(events.WaitFor("AllContactsComplete"), DataTable)
                          Assert.True(SpinWait.SpinUntil(Function() reported = table.Rows.Count, 10000), "progress reports: " & reported)
+                     End Sub)
+    End Sub
+
+    ''' <summary>A named contact confirmed unchanged in the edit dialog keeps its first name, last name and full name.</summary>
+    <Theory, InlineData("Anna Meyer", "Anna", "Meyer"), InlineData("Meyer", "", "Meyer")>
+    Public Sub CreateContact_ConfirmedUnchanged_KeepsItsName(fullName As String, firstName As String, lastName As String)
+        OnThreadPool(Sub()
+                         Dim tasks = NewTasks("crm3", "geheim")
+                         Dim events = Connect(tasks)
+                         tasks.CreateContact(New ContactItem With {.FullName = fullName, .TelephoneNumber = "+49 30 5551"}, True)
+                         Dim fields = Record(CStr(events.WaitFor("CreateContactComplete")))
+                         Assert.Contains("fullname=" & fullName, fields)
+                         Assert.Contains("firstname=" & firstName, fields)
+                         Assert.Contains("lastname=" & lastName, fields)
                      End Sub)
     End Sub
 

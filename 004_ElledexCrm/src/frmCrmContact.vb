@@ -3,8 +3,9 @@ Public Class frmCrmContact
         InitializeComponent()
         Me.Contact = newContact
         txtCompany.Text = newContact.CompanyName
-        ' The last-name box starts with FullName.
-        txtLastname.Text = newContact.FullName
+        ' The name boxes start with the name parts, which OK joins again to FullName.
+        txtFirstname.Text = newContact.Firstname
+        txtLastname.Text = newContact.Lastname
         txtNumber.Text = newContact.TelephoneNumber
     End Sub
 
@@ -26,8 +27,8 @@ Public Class frmCrmContact
             txtLastname.Focus()
         Else
             Contact.CompanyName = txtCompany.Text
-            ' "Anna" and "Meyer" give "Anna Meyer".
-            Contact.FullName = String.Format("{0} {1}", txtFirstname.Text, txtLastname.Text)
+            ' "Anna" and "Meyer" give "Anna Meyer", an empty first name just "Meyer".
+            Contact.FullName = String.Format("{0} {1}", txtFirstname.Text, txtLastname.Text).Trim()
             Contact.Firstname = txtFirstname.Text
             Contact.Lastname = txtLastname.Text
             Contact.TelephoneNumber = txtNumber.Text
