@@ -270,6 +270,18 @@ Public Class CrmTests
                      End Sub)
     End Sub
 
+    ''' <summary>On the newer SDK path a phone call with an account has the account as its party, as on CRM 3 and 4.</summary>
+    <Fact>
+    Public Sub SdkPath_PhoneCallWithAnAccount_HasTheAccountAsParty()
+        OnThreadPool(Sub()
+                         Dim tasks = NewTasks("sdk", "geheim")
+                         Dim events = Connect(tasks)
+                         Dim account = crm.Dump().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).First(Function(l) l.StartsWith("account ")).Split(" "c)(1)
+                         tasks.SetPhonecallGUID(New CallData With {.Calldirection = True, .ContactGuid = account, .Subject = "Anruf Firma"})
+                         Assert.Contains("to=account:" & account, Record(CStr(events.WaitFor("SetPhoneCallGUIDComplete"))))
+                     End Sub)
+    End Sub
+
     ''' <summary>With the server gone after the connect, loading the contacts or creating one reports AuthentificationError.</summary>
     <Theory, InlineData("contacts"), InlineData("contact")>
     Public Sub ServerGone_JobReportsAuthentificationError(job As String)

@@ -250,6 +250,8 @@ Public Class CRMV6
             End With
 
             coll = SearchContactGUID(callData.ContactGuid)
+            ' A GUID that names no contact may name an account, which is then the party.
+            If coll IsNot Nothing AndAlso coll.Entities.Count = 0 Then coll = SearchAccountGUID(callData.ContactGuid)
             If Not coll Is Nothing AndAlso coll.Entities.Count > 0 Then
                 called = ConvertEntityCollectionToActivityPartyArray(coll)
             End If

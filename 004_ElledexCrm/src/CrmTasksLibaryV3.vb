@@ -218,8 +218,9 @@ Friend Class CrmTasksLibaryV3
         End If
         Dim pC As New CrmSdk.phonecall
         Dim pCallGuid As New Guid(phoneCallGuid)
-        pC.ownerid = New CrmSdk.Owner
-        pC.ownerid.Value = contactID
+        ' The contact becomes the call's party, on the side the string overload below gives it.
+        Dim party As New CrmSdk.activityparty With {.partyid = New CrmSdk.Lookup With {.type = CrmSdk.EntityName.contact.ToString, .Value = contactID}}
+        If SearchPhonecallGUID(phoneCallGuid).Rows(0).Item("Ausgehend").ToString.ToLower = "false" Then pC.from = {party} Else pC.to = {party}
         pC.activityid = New CrmSdk.Key
         pC.activityid.Value = pCallGuid
         _CrmService.Update(pC)
@@ -322,7 +323,7 @@ Friend Class CrmTasksLibaryV3
             Dim pCall As New CrmSdk.phonecall
             pCall.scheduledend = New CrmSdk.CrmDateTime
             ' The call's start time is stored in scheduledend.
-            pCall.scheduledend.Value = callData.StartTime.ToString("yyyy/MM/ddTHH:mm")
+            pCall.scheduledend.Value = callData.StartTime.ToString("yyyy/MM/ddTHH:mm", Globalization.CultureInfo.InvariantCulture)
             pCall.subject = callData.Subject
             pCall.directioncode = New CrmSdk.CrmBoolean
             pCall.directioncode.Value = callData.Calldirection

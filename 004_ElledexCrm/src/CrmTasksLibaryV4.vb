@@ -403,7 +403,7 @@ Friend Class CrmTasksLibaryV4
             Dim pCall As New Crm4Sdk.phonecall()
             pCall.scheduledend = New Crm4Sdk.CrmDateTime()
             ' Precision is whole minutes; seconds are dropped.
-            pCall.scheduledend.Value = callData.StartTime.ToString("yyyy/MM/ddTHH:mm")
+            pCall.scheduledend.Value = callData.StartTime.ToString("yyyy/MM/ddTHH:mm", Globalization.CultureInfo.InvariantCulture)
             pCall.subject = callData.Subject
             pCall.directioncode = New Crm4Sdk.CrmBoolean
             pCall.directioncode.Value = callData.Calldirection
