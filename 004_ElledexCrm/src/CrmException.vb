@@ -19,11 +19,12 @@ Public Class CRMException
     ''' </summary>
     Public Shared Sub Add(ByRef sender As Object, newException As Exception, messageboxstyle As Microsoft.VisualBasic.MsgBoxStyle)
         Dim exeptionList As New List(Of String)
-        ' If reading fails, the list stays empty and the rewrite below keeps only the new entry.
+        Dim readFailed As Boolean
+        ' If reading fails, the log is not rewritten, as the rewrite would keep only the new entry.
         Try ' log file auslesen
             exeptionList = TXT2ListOfString()
         Catch ex As Exception
-            'puffet Fehler
+            readFailed = True
         End Try
 
         Try ' Fehlertext zusammensetzen
@@ -41,7 +42,7 @@ Public Class CRMException
             End Try
             ' The blank line separates this entry from the next one.
             exeptionList.Add("")
-            ListOfString2TXT(exeptionList)
+            If Not readFailed Then ListOfString2TXT(exeptionList)
             ' Only Critical shows the full ToString text with the stack trace; every other style
             ' shows just the message.
             Select Case messageboxstyle
@@ -105,23 +106,24 @@ Public Class CRMException
 
             ' The zip sits beside the log and File.Create overwrites it each time.
             Dim zipFileName As String = String.Format("{0}\ErrorLogFile.zip", New FileInfo(exceptionFilePath).DirectoryName)
-            Dim s As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(zipFileName))
-            s.SetLevel(9) ' 0-9, 9 being the highest level of compression  
+            Using s As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(zipFileName))
+                s.SetLevel(9) ' 0-9, 9 being the highest level of compression  
 
-            Dim fs = File.OpenRead(exceptionFilePath)
-            ' The upper bound is length minus one, so an empty log (length 0) gives bound -1,
-            ' which is an empty array.
-            Dim buffer(fs.Length - 1) As Byte
-            fs.Read(buffer, 0, buffer.Length)
-            Dim entry As New ICSharpCode.SharpZipLib.Zip.ZipEntry(Path.GetFileName(exceptionFilePath))
-            entry.DateTime = DateTime.Now
-            ' The entry size is set before PutNextEntry writes the entry header.
-            entry.Size = fs.Length
-            fs.Close()
-            s.PutNextEntry(entry)
-            s.Write(buffer, 0, buffer.Length)
-            s.Finish()
-            s.Close()
+                Dim fs = File.OpenRead(exceptionFilePath)
+                ' The upper bound is length minus one, so an empty log (length 0) gives bound -1,
+                ' which is an empty array.
+                Dim buffer(fs.Length - 1) As Byte
+                fs.Read(buffer, 0, buffer.Length)
+                Dim entry As New ICSharpCode.SharpZipLib.Zip.ZipEntry(Path.GetFileName(exceptionFilePath))
+                entry.DateTime = DateTime.Now
+                ' The entry size is set before PutNextEntry writes the entry header.
+                entry.Size = fs.Length
+                fs.Close()
+                s.PutNextEntry(entry)
+                s.Write(buffer, 0, buffer.Length)
+                s.Finish()
+                s.Close()
+            End Using
             Return zipFileName
         Catch ex As Exception
             ' Any failure returns Nothing instead of a path.
