@@ -103,6 +103,66 @@ Public Class OpenScapeTests
         Assert.False(foreign.LoggdIn)
     End Sub
 
+    ''' <summary>A session that the PBX answers with 401 is left: after one message the line logs in again (with the login given anew).</summary>
+    <Fact>
+    Public Sub ExpiredSession_ConnectLogsInAgain_AfterOneMessage()
+        Dim first As New TK.OpenScape With {.UserName = "tordeza", .Password = "geheim", .Extension = "100"}
+        Assert.True(first.Login())
+        pbx.Send("expire")
+        pbx.WaitFor("sessions expired")
+        Dim line As New TK.OpenScape With {.UserName = "tordeza", .Password = "geheim", .Extension = "100", .Hostname = "127.0.0.1", .SID = first.SID}
+        Dim boxes As New HashSet(Of Form)
+        Using closer As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                            Dim dlg = TryCast(f, frmLogin)
+                                            If dlg IsNot Nothing Then
+                                                dlg.txtUser.Text = "tordeza" : dlg.txtPasswort.Text = "geheim" : dlg.cboExtension.Text = "100"
+                                                dlg.DialogResult = DialogResult.OK
+                                            ElseIf f.GetType().Name.Contains("MessageBox") AndAlso boxes.Add(f) Then
+                                                ' Every try on the expired session asks again: ended after the third.
+                                                If boxes.Count > 2 Then line.SID = ""
+                                                f.Close()
+                                            End If
+                                        Next
+                                    End Sub
+            closer.Start()
+            Try
+                Assert.True(line.Connect())
+            Finally
+                line.Disconnect()
+                File.Delete(Common.FilePathLoginLocal)
+            End Try
+        End Using
+        Assert.Single(boxes)
+    End Sub
+
+    ''' <summary>Disconnect ends the listening: the line logs in no more after its logout.</summary>
+    <Fact>
+    Public Sub Disconnect_WhileListening_LogsInNoMore()
+        Do While pbx.Lines.TryTake(Nothing) : Loop
+        Dim line As New TK.OpenScape With {.UserName = "tordeza", .Password = "geheim", .Extension = "100"}
+        Assert.True(line.Connect())
+        pbx.WaitFor("SetFilter")
+        line.Disconnect()
+        pbx.WaitFor("Logout")
+        Thread.Sleep(2000)
+        Assert.DoesNotContain(pbx.Lines, Function(l) l.StartsWith("Login"))
+    End Sub
+
+    ''' <summary>While the PBX is unreachable the listening line asks again after a pause, not at once.</summary>
+    <Fact>
+    Public Sub Listening_PbxUnreachable_AsksAgainAfterAPause()
+        Do While pbx.Lines.TryTake(Nothing) : Loop
+        Dim line As New TK.OpenScape With {.UserName = "tordeza", .Password = "geheim", .Extension = "100"}
+        Assert.True(line.Connect())
+        pbx.WaitFor("SetFilter")
+        pbx.Send("down 3")
+        Thread.Sleep(3500)
+        line.Disconnect()
+        Assert.InRange(pbx.Lines.AsEnumerable().Count(Function(l) l.Contains("the PBX is down")), 1, 2)
+    End Sub
+
     <Fact>
     Public Sub Redirect_RingingCallIsTransferredToTheChosenExtension()
         Dim line As New TK.OpenScape With {.UserName = "tordeza", .Password = "geheim", .Extension = "100"}

@@ -10,6 +10,8 @@
 '   ring NUMBER [EXT]   an outside call from NUMBER rings at EXT
 '   connect [EXT]       the call at EXT is answered
 '   hangup [EXT]        the call at EXT ends
+'   expire              the sessions end; their requests are answered 401 Unauthorized
+'   down SECONDS        for that long each connection is closed unanswered (the PBX unreachable)
 ' Each request (but empty GetEvents) and each change is written to stdout as one line.
 Imports System.Net
 Imports System.Net.Security
@@ -31,6 +33,8 @@ Public Module Program
     ReadOnly CstaCommands As String() = {"MakeCall", "TransferCall", "ClearConnection", "AnswerCall"}
     ReadOnly users As New Dictionary(Of String, String())(StringComparer.OrdinalIgnoreCase)
     ReadOnly sessions As New Dictionary(Of String, Session)
+    ReadOnly expired As New HashSet(Of String)
+    Private downUntil As Date
     ReadOnly calls As New List(Of PbxCall)
     ReadOnly gate As New Object
     Private lastId As Integer
@@ -80,6 +84,11 @@ Public Module Program
                         Else
                             Change(c, Nothing)
                         End If
+                    Case "expire"
+                        expired.UnionWith(sessions.Keys) : sessions.Clear()
+                        Console.WriteLine("sessions expired")
+                    Case "down"
+                        downUntil = Date.Now.AddSeconds(CDbl(w(1))) : Monitor.PulseAll(gate)
                     Case Else
                         If line.Trim() <> "" Then Console.WriteLine("unknown line: " & line)
                 End Select
@@ -115,8 +124,10 @@ Public Module Program
                 Dim reader As New IO.StreamReader(ssl)
                 Dim target = reader.ReadLine().Split(" "c)(1)
                 Do While reader.ReadLine() <> "" : Loop
-                Dim body = Text.Encoding.UTF8.GetBytes(Answer(New Uri("https://127.0.0.1" & target)))
-                Dim head = Text.Encoding.ASCII.GetBytes(String.Format("HTTP/1.1 200 OK{0}Content-Type: text/xml; charset=utf-8{0}Content-Length: {1}{0}Connection: close{0}{0}", vbCrLf, body.Length))
+                If Date.Now < downUntil Then Throw New IO.IOException("the PBX is down")
+                Dim result = Answer(New Uri("https://127.0.0.1" & target))
+                Dim body = Text.Encoding.UTF8.GetBytes(If(result, ""))
+                Dim head = Text.Encoding.ASCII.GetBytes(String.Format("HTTP/1.1 {2}{0}Content-Type: text/xml; charset=utf-8{0}Content-Length: {1}{0}Connection: close{0}{0}", vbCrLf, body.Length, If(result Is Nothing, "401 Unauthorized", "200 OK")))
                 ssl.Write(head, 0, head.Length)
                 ssl.Write(body, 0, body.Length)
             Catch ex As Exception
@@ -134,7 +145,8 @@ Public Module Program
         Dim cmd = If(uri.AbsolutePath.EndsWith("/GetEvents"), "GetEvents", If(q.ContainsKey("cmd"), q("cmd"), ""))
         Dim arg = Function(name As String) If(q.ContainsKey(name), q(name), "")
         Dim result = Reply(cmd, arg)
-        If result.Length > 0 Then Console.WriteLine("{0} {1} -> {2}", cmd, String.Join(" ", q.Where(Function(p) p.Key <> "cmd" AndAlso p.Key <> "gsPass").Select(Function(p) p.Key & "=" & p.Value)), result)
+        If result Is Nothing Then Console.WriteLine("{0} gsSession={1} -> 401", cmd, arg("gsSession"))
+        If result?.Length > 0 Then Console.WriteLine("{0} {1} -> {2}", cmd, String.Join(" ", q.Where(Function(p) p.Key <> "cmd" AndAlso p.Key <> "gsPass").Select(Function(p) p.Key & "=" & p.Value)), result)
         Return result
     End Function
 
@@ -149,11 +161,12 @@ Public Module Program
                 sessions(sid) = New Session With {.User = arg("gsUser")}
                 Return "<result><ID>" & sid & "</ID></result>"
             End If
+            If expired.Contains(arg("gsSession")) Then Return Nothing
             If Not sessions.TryGetValue(arg("gsSession"), s) Then Return fail("not_logged_in")
             Dim c = calls.LastOrDefault(Function(x) x.Device = arg("deviceID"))
             Select Case cmd
                 Case "Logout"
-                    sessions.Remove(arg("gsSession"))
+                    sessions.Remove(arg("gsSession")) : Monitor.PulseAll(gate)
                 Case "MonitorStart"
                     If arg("deviceObject") <> users(s.User)(1) Then Return fail("INVALID_DEVICE")
                     s.Device = arg("deviceObject")

@@ -11,12 +11,15 @@ Class OpenScape
     Public Property Extension As String
     Public Property SID As String
     Public Property LoggdIn As Boolean
+    ''' <summary>Set by Disconnect: the listener logs in no more and is not started again.</summary>
+    Private disconnected As Boolean
 
     Public Event NewCallState(callState As CallState)
 
     Public Function Connect() As Boolean
         Try
             Dim res As String
+            disconnected = False
             If Login() Then
                 'Device in Überwachung aufnehmen
                 Try
@@ -81,6 +84,7 @@ Class OpenScape
     End Function
 
     Public Sub Disconnect()
+        disconnected = True
         If LoggdIn Then
             Try
                 Try
@@ -129,6 +133,9 @@ Class OpenScape
                                 Password = ""
                                 Exit Do
                             End If
+                            ' Unreachable PBX: asked again after a pause, not at once.
+                            Logging.AddError(Me, ex, CType(-1, MsgBoxStyle))
+                            Threading.Thread.Sleep(5000)
                         End Try
                     End If
 
@@ -179,7 +186,7 @@ Class OpenScape
                                           Catch ex As Exception
                                               Logging.Save(ex, Me)
                                           End Try
-                                          ListenAsync()
+                                          If Not disconnected Then ListenAsync()
                                       End Sub)
         Catch ex As Exception
             Logging.Save(ex, Me)
@@ -315,7 +322,9 @@ Class OpenScape
 
     Public Function Login(Optional errortext As String = "") As Boolean
         Try
-            If SID.IsNotEmptyOrWhiteSpace AndAlso SID.Length > 1 Then
+            If disconnected Then Return False
+            ' A session stays in use until a 401 clears the password.
+            If SID.IsNotEmptyOrWhiteSpace AndAlso SID.Length > 1 AndAlso Password.IsNotEmptyOrWhiteSpace Then
                 Return True
             End If
             If UserName.IsEmptyOrWhiteSpace OrElse Password.IsEmptyOrWhiteSpace OrElse
