@@ -163,6 +163,17 @@ Public Class OpenScapeTests
         Assert.InRange(pbx.Lines.AsEnumerable().Count(Function(l) l.Contains("the PBX is down")), 1, 2)
     End Sub
 
+    ''' <summary>The saved login's password comes back whole, on one line, whatever salt it was written with.</summary>
+    <Fact>
+    Public Sub SavedPassword_EverySalt_ReadsBackOnOneLine()
+        For n = 1 To 3000
+            Dim saved = PWDCrypter.Crypt("geheim")
+            Assert.DoesNotContain(vbLf, saved)
+            Assert.DoesNotContain(vbCr, saved)
+            Assert.Equal("geheim", PWDCrypter.Decrypt(saved))
+        Next
+    End Sub
+
     <Fact>
     Public Sub Redirect_RingingCallIsTransferredToTheChosenExtension()
         Dim line As New TK.OpenScape With {.UserName = "tordeza", .Password = "geheim", .Extension = "100"}

@@ -10,7 +10,11 @@ Module PWDCrypter
         Dim cryptStr As String = [String].Empty
         Dim c As Char() = str.ToCharArray()
         Dim random__1 As New Random()
-        Dim salt As Integer = random__1.[Next](0, 256)
+        Dim salt As Integer
+        ' No character may become a line break, which would split the line the password is saved on.
+        Do
+            salt = random__1.[Next](0, 256)
+        Loop While c.Any(Function(ch) (Asc(ch) Xor salt) = 10 OrElse (Asc(ch) Xor salt) = 13)
         For Each ch As Char In c
             Dim i As Integer = Asc(ch)
             Dim val As Char = Chr(i Xor salt)
@@ -30,9 +34,10 @@ Module PWDCrypter
         Dim cryptStr As String = [String].Empty
         Dim salt As Integer = Integer.Parse(str.Substring(str.LastIndexOf("\") + 1))
         str = str.Substring(0, str.LastIndexOf("\"))
-        Dim cArray As String() = str.Split("\"c)
-        For Each s In cArray
-            Dim i As Integer = Asc(CChar(s))
+        ' Each character is followed by its separator, so the characters stand at the even places
+        ' (a character that is itself the separator included).
+        For n As Integer = 0 To str.Length - 1 Step 2
+            Dim i As Integer = Asc(str(n))
             Dim val As Char = Chr(i Xor salt)
             cryptStr += val.ToString()
         Next
