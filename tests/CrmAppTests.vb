@@ -151,4 +151,24 @@ Public Class CrmAppTests
         End Using
     End Sub
 
+    ''' <summary>A phone book answer without its hit count gives no hit, as an empty answer does, instead of failing the lookup.</summary>
+    <Fact>
+    Public Sub SearchCH_AnswerWithoutHitCount_GivesNoHit()
+        Dim data = Path.GetTempFileName()
+        File.WriteAllText(data, "<feed xmlns=""http://www.w3.org/2005/Atom""/>")
+        Dim exe = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "SearchService.exe")
+        Using phonebook = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" 127.0.0.3 80 ""{1}""", exe, data)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Try
+                phonebook.StandardOutput.ReadLine()
+                Dim settings As New IWorkerItem.Settings With {.Contact = New ContactItem}
+                Worker.FindContactFromWeb("+41443334455", settings)
+                Assert.Equal("0041443334455", settings.Contact.TelephoneNumber)
+                Assert.Equal("", settings.WebSearchAdress)
+            Finally
+                phonebook.Kill()
+                File.Delete(data)
+            End Try
+        End Using
+    End Sub
+
 End Class

@@ -64,6 +64,7 @@ Public Class SearchCH
       If IsNumeric(Telnummer) AndAlso Telnummer(0) <> "-" Then
         bIsNum = True
       End If
+      If Not bIsNum Then Return tmpList.ToArray
       Dim request As WebRequest = WebRequest.Create(String.Format("http://tel.search.ch/api/?was={0}&key=YOUR_SEARCH_CH_API_KEY", Telnummer))
       Dim Response As WebResponse = request.GetResponse()
       ' Only a 200 response is parsed; any other status gives an empty array.
@@ -87,7 +88,8 @@ Public Class SearchCH
   End Function
 
   Private Shared Function GenerateContacts(xmlDoc As XmlDocument) As List(Of ContactItem)
-    Dim tmpList As List(Of ContactItem)
+    ' An answer without a numeric totalResults gives an empty list.
+    Dim tmpList As New List(Of ContactItem)
     Try
       Dim Treffer As Integer = Convert.ToInt32(xmlDoc.GetElementsByTagName("totalResults", "http://a9.com/-/spec/opensearchrss/1.0/")(0).InnerText)
       tmpList = New List(Of ContactItem)

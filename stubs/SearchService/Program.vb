@@ -41,7 +41,8 @@ Module Program
         For Each entry In feed.Root.Elements(atom + "entry").ToList()
             If National(entry.Element(tel + "phone")?.Value) <> National(number) Then entry.Remove()
         Next
-        feed.Root.Element(search + "totalResults").Value = feed.Root.Elements(atom + "entry").Count().ToString()
+        Dim total = feed.Root.Element(search + "totalResults")
+        If total IsNot Nothing Then total.Value = feed.Root.Elements(atom + "entry").Count().ToString()
         Return feed
     End Function
 
