@@ -117,8 +117,9 @@ Public Class HotKey
                 ts = Date.Now - start
                 isCorrectText = bakText <> newText OrElse ts.Seconds > 3
             Loop Until isCorrectText
-            ' The earlier clipboard content is put back; the copied text is only returned.
-            Clipboard.SetText(bakText)
+            ' The earlier clipboard text is put back (none: the clipboard is cleared); the copied
+            ' text is only returned.
+            If bakText = "" Then Clipboard.Clear() Else Clipboard.SetText(bakText)
 
         Catch ex As Exception
             Logging.AddError(Me, ex, CType(-1, MsgBoxStyle), Nothing)

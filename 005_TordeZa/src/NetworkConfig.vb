@@ -348,10 +348,10 @@ Public Class NetworkConfig
         ' This empty array only supplies the array type for the XmlSerializer.
         Dim configData As NetworkConfiguration() = configs.ToArray
 
-        Dim reader As New StreamReader(pathToNetworkConfigFile)
-        Dim xs As New XmlSerializer(configData.GetType)
-        configData = DirectCast(xs.Deserialize(reader), NetworkConfiguration())
-        reader.Close()
+        Using reader As New StreamReader(pathToNetworkConfigFile)
+            Dim xs As New XmlSerializer(configData.GetType)
+            configData = DirectCast(xs.Deserialize(reader), NetworkConfiguration())
+        End Using
 
         Logging.AddLog("Netzwerkonfiguration erfolgreich geladen.", True)
         Return configData
@@ -440,10 +440,10 @@ Public Class NetworkConfig
             Dim networkConfigFile As String = String.Format("{0}\{1}", networkConfigFolderPath, NetworkConfigFileName)
             Logging.AddLog("Schreibe Netzwerkkonfiguration - {0}".FormatWith(networkConfigFile), False)
 
-            Dim writer As New StreamWriter(networkConfigFile)
-            Dim xs As New XmlSerializer(config.GetType())
-            xs.Serialize(writer, config)
-            writer.Close()
+            Using writer As New StreamWriter(networkConfigFile)
+                Dim xs As New XmlSerializer(config.GetType())
+                xs.Serialize(writer, config)
+            End Using
             Logging.AddLog("Netzwerkkonfiguration gespeichert - {0}".FormatWith(networkConfigFile), True)
         Catch ex As Exception
             Logging.Save(ex, "Networkkonfiguration", MsgBoxStyle.Critical, "Netzwerkkonfiguration konnte nicht gespeichert werden !")

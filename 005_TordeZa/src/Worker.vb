@@ -530,8 +530,8 @@ Public Class Worker
             End If
 
             ' If the call already ended before the GUID arrived, the duration is sent now.
-            ' Elapsed.Minutes is the 0–59 minutes component, not a rounded total: 90 s gives 1.
-            If timer.IsRunning = False Then Crm.SetPhonecallDuration(journalId, timer.Elapsed.Minutes)
+            ' In whole minutes, rounded as at the call's end: 90 s gives 2.
+            If timer.IsRunning = False Then Crm.SetPhonecallDuration(journalId, CInt(timer.Elapsed.TotalMinutes))
             _phonecallguid = phoneCallGUID
             SetPhonCallContact()
         End Sub
@@ -593,7 +593,7 @@ Public Class Worker
             If ItemSettings.WebSearchAdress.IsNotEmptyOrWhiteSpace Then
                 If Not String.IsNullOrEmpty(ItemSettings.Contact.Street) Then mailBody &= $"{My.Resources.LanguageStrings.Global_Street}: {ItemSettings.Contact.Street}{"<br>"}"
                 If Not String.IsNullOrEmpty(ItemSettings.Contact.City) AndAlso Not String.IsNullOrEmpty(ItemSettings.Contact.PostalCode) Then mailBody &= $"{My.Resources.LanguageStrings.Global_City}: {ItemSettings.Contact.PostalCode} {ItemSettings.Contact.City}{"<br>"}"
-                If Not String.IsNullOrEmpty(ItemSettings.Contact.Street) Then mailBody &= $"{My.Resources.LanguageStrings.Global_EMail}: {ItemSettings.Contact.EmailAddress}{"<br>"}"
+                If Not String.IsNullOrEmpty(ItemSettings.Contact.EmailAddress) Then mailBody &= $"{My.Resources.LanguageStrings.Global_EMail}: {ItemSettings.Contact.EmailAddress}{"<br>"}"
                 mailBody &= $"{"<br>"}{My.Resources.LanguageStrings.HtmlGoYello.FormatWith(ItemSettings.WebSearchAdress)}{"<br>"}{"<br>"}"
 
             End If
@@ -711,6 +711,7 @@ Public Class Worker
                 ' Creation is skipped once an EntryID exists or Created is set. A contact is
                 ' therefore created at most once.
                 If Contact IsNot Nothing AndAlso Contact.EntryID.IsNotEmptyOrWhiteSpace Then Return
+                If Contact Is Nothing Then Contact = New ContactItem With {.TelephoneNumber = ItemSettings.PhoneNumber}
                 If Contact.Created Then Return
                 OLNew.CreateContact(Me.ItemSettings)
                 AddContact()
@@ -1160,7 +1161,7 @@ Public Class Worker
                 If ItemSettings.WebSearchAdress.IsNotEmptyOrWhiteSpace Then
                     If Not String.IsNullOrEmpty(ItemSettings.Contact.Street) Then mailBody &= $"{My.Resources.LanguageStrings.Global_Street}: {ItemSettings.Contact.Street} {ItemSettings.Contact.HouseNumber}{"<br>"}"
                     If Not String.IsNullOrEmpty(ItemSettings.Contact.City) AndAlso Not String.IsNullOrEmpty(ItemSettings.Contact.PostalCode) Then mailBody &= $"{My.Resources.LanguageStrings.Global_City}: {ItemSettings.Contact.PostalCode} {ItemSettings.Contact.City}{"<br>"}"
-                    If Not String.IsNullOrEmpty(ItemSettings.Contact.Street) Then mailBody &= $"{My.Resources.LanguageStrings.Global_EMail}: {ItemSettings.Contact.EmailAddress}{"<br>"}"
+                    If Not String.IsNullOrEmpty(ItemSettings.Contact.EmailAddress) Then mailBody &= $"{My.Resources.LanguageStrings.Global_EMail}: {ItemSettings.Contact.EmailAddress}{"<br>"}"
                     mailBody &= $"{"<br>"}{My.Resources.LanguageStrings.HtmlGoYello.FormatWith(ItemSettings.WebSearchAdress)}{"<br>"}{"<br>"}"
 
                 End If

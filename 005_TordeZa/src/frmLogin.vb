@@ -51,7 +51,7 @@ Public Class frmLogin
         Me.txtPasswort.SelectAll()
     End Sub
 
-    Private Sub txt_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtPasswort.KeyUp, cboExtension.KeyUp
+    Private Sub txt_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtUser.KeyUp, txtPasswort.KeyUp, cboExtension.KeyUp
         If sender Is Me.cboExtension Then
             Me.cboExtension.Properties.Appearance.ForeColor = Color.Black
         End If

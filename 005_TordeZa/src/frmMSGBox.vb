@@ -57,6 +57,7 @@ Public Class frmMSGBox
 
     ''' <summary>A box that ends TordeZa ends it however it is closed, also while frmMain is being made.</summary>
     Private Sub frmMSGBox_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        timer.Stop()
         If closeElledexAfterDisplay Then MainFrm?.ApplicationExit(True)
     End Sub
 

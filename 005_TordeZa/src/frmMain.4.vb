@@ -248,6 +248,7 @@ Partial Class frmMain
                     Dim dlg2 As New frmMSGBox(LanguageStrings.NoProfile, MsgBoxStyle.Critical, True, "TordeZa")
                     dlg2.ShowDialog()
                     ApplicationExit(True)
+                    Exit Sub
                 End If
 
             End If

@@ -337,6 +337,7 @@ Public Module Logging
     ''' </summary>
     Public Function CreateErrorAndLogFileZip() As String
         CheckFilePathFiles()
+        Dim ZipOutput As Zip.ZipOutputStream = Nothing
         Try
             'Wenn nur logfile wir datei erzeugen, da wir mit einem Writer die Datei öffnen...
             If IO.File.Exists(exceptionFilePath) = False Then
@@ -349,7 +350,7 @@ Public Module Logging
 
             ' The zip stays in the local folder even when the logs live on the network share.
             Dim newzipPath = $"{My.Resources.ConfigPath.FormatWith(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))}\errorLogFile.zip"
-            Dim ZipOutput As Zip.ZipOutputStream = New Zip.ZipOutputStream(IO.File.Create(newzipPath))
+            ZipOutput = New Zip.ZipOutputStream(IO.File.Create(newzipPath))
             ' 9 is SharpZipLib's highest compression level.
             ZipOutput.SetLevel(9)
             Dim fsExceptionLog As FileStream = File.OpenRead(exceptionFilePath)
@@ -378,6 +379,8 @@ Public Module Logging
             ZipOutput.Close()
             Return newzipPath
         Catch ex As Exception
+            ' The zip file is closed, so the next try can create it again.
+            ZipOutput?.Close()
             Return Nothing
         End Try
     End Function
@@ -460,7 +463,7 @@ Public Module Logging
     ''' </summary>
     Public Sub Save(ex As Exception, Optional sender As Object = Nothing, Optional messageboxstyle As MsgBoxStyle = MsgBoxStyle.Critical, Optional additionalTextForUserMSGOrLogging As String = Nothing)
         ' Forwards to AddError, where a Nothing sender becomes an empty string.
-        AddError(sender, ex, messageboxstyle)
+        AddError(sender, ex, messageboxstyle, additionalTextForUserMSGOrLogging)
     End Sub
 
 End Module
