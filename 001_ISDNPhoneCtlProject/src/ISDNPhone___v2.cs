@@ -6,7 +6,7 @@ namespace ISDNPhoneCtlProject {
     /// </summary>
     [global::System.Runtime.InteropServices.ComImport()]
     [global::System.Runtime.InteropServices.Guid("9922752A-4447-4E23-A5C3-1893BFE6FE60")]
-    [global::System.Runtime.InteropServices.TypeLibType(((short)(16)))]
+    [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     public interface ISDNPhone___v2 {
         
         /// <summary>

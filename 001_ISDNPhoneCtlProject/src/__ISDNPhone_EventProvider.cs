@@ -4,7 +4,6 @@ using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
 using System.Threading;
-using ISDNPhoneCtlProject;
 
 namespace ISDNPhoneCtlProject
 {
@@ -72,16 +71,16 @@ namespace ISDNPhoneCtlProject
 					}
 					// A helper carries exactly one delegate, so the remove loop can tell event
 					// kinds apart by which delegate field is non-null.
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
 					// If Advise throws, the helper is never added to the list, and the finally
 					// block still releases the lock.
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
 					// The cookie is the only handle Unadvise accepts later, so it has to be kept
 					// with the helper.
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_IncomingCallDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_IncomingCallDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -97,23 +96,23 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
+						int index = 0;
 						// With an empty list the whole search is skipped.
-						if (num < count)
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
 								// Equals on a delegate matches the same target and method. Helpers
 								// for other events hold null here and are passed over. Only the
 								// first match is removed.
-								if (__ISDNPhone_SinkHelper.m_IncomingCallDelegate != null && __ISDNPhone_SinkHelper.m_IncomingCallDelegate.Equals(value))
+								if (sinkHelper.m_IncomingCallDelegate != null && sinkHelper.m_IncomingCallDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									// A delegate that was never added is ignored without an error.
 									return;
@@ -121,8 +120,8 @@ namespace ISDNPhoneCtlProject
 							}
 							// The helper leaves the list before Unadvise. If Unadvise throws, the
 							// subscription is already gone from the list.
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							// count was taken before RemoveAt, and a match means count is at least
 							// 1. So a value of 1 means the list is now empty. Example: one
 							// IncomingCall and one Held subscriber give count 2, so removing
@@ -161,12 +160,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_IncomingCallAdditionalNumberInformationDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_IncomingCallAdditionalNumberInformationDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -181,25 +180,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_IncomingCallAdditionalNumberInformationDelegate != null && __ISDNPhone_SinkHelper.m_IncomingCallAdditionalNumberInformationDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_IncomingCallAdditionalNumberInformationDelegate != null && sinkHelper.m_IncomingCallAdditionalNumberInformationDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -231,12 +230,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_IncomingPhoneCallDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_IncomingPhoneCallDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -251,25 +250,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_IncomingPhoneCallDelegate != null && __ISDNPhone_SinkHelper.m_IncomingPhoneCallDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_IncomingPhoneCallDelegate != null && sinkHelper.m_IncomingPhoneCallDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -300,12 +299,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_CallProgressDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_CallProgressDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -320,25 +319,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_CallProgressDelegate != null && __ISDNPhone_SinkHelper.m_CallProgressDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_CallProgressDelegate != null && sinkHelper.m_CallProgressDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -370,12 +369,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_ConnectedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_ConnectedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -390,25 +389,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_ConnectedDelegate != null && __ISDNPhone_SinkHelper.m_ConnectedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_ConnectedDelegate != null && sinkHelper.m_ConnectedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -439,12 +438,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_DisconnectedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_DisconnectedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -459,25 +458,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_DisconnectedDelegate != null && __ISDNPhone_SinkHelper.m_DisconnectedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_DisconnectedDelegate != null && sinkHelper.m_DisconnectedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -508,12 +507,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_HeldDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_HeldDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -528,25 +527,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_HeldDelegate != null && __ISDNPhone_SinkHelper.m_HeldDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_HeldDelegate != null && sinkHelper.m_HeldDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -577,12 +576,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_RetrievedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_RetrievedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -597,25 +596,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_RetrievedDelegate != null && __ISDNPhone_SinkHelper.m_RetrievedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_RetrievedDelegate != null && sinkHelper.m_RetrievedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -646,12 +645,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_SuspendedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_SuspendedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -666,25 +665,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_SuspendedDelegate != null && __ISDNPhone_SinkHelper.m_SuspendedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_SuspendedDelegate != null && sinkHelper.m_SuspendedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -715,12 +714,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_ResumedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_ResumedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -735,25 +734,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_ResumedDelegate != null && __ISDNPhone_SinkHelper.m_ResumedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_ResumedDelegate != null && sinkHelper.m_ResumedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -784,12 +783,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_DialtonesDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_DialtonesDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -804,25 +803,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_DialtonesDelegate != null && __ISDNPhone_SinkHelper.m_DialtonesDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_DialtonesDelegate != null && sinkHelper.m_DialtonesDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -853,12 +852,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_UserMessageDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_UserMessageDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -873,25 +872,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_UserMessageDelegate != null && __ISDNPhone_SinkHelper.m_UserMessageDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_UserMessageDelegate != null && sinkHelper.m_UserMessageDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -922,12 +921,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_IncomingAudioFormatDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_IncomingAudioFormatDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -942,25 +941,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_IncomingAudioFormatDelegate != null && __ISDNPhone_SinkHelper.m_IncomingAudioFormatDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_IncomingAudioFormatDelegate != null && sinkHelper.m_IncomingAudioFormatDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -991,12 +990,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_InformationElementDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_InformationElementDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -1011,25 +1010,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_InformationElementDelegate != null && __ISDNPhone_SinkHelper.m_InformationElementDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_InformationElementDelegate != null && sinkHelper.m_InformationElementDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -1060,12 +1059,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_GiveMoreDataDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_GiveMoreDataDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -1080,25 +1079,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_GiveMoreDataDelegate != null && __ISDNPhone_SinkHelper.m_GiveMoreDataDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_GiveMoreDataDelegate != null && sinkHelper.m_GiveMoreDataDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -1129,12 +1128,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_YouGotDataDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_YouGotDataDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -1149,25 +1148,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_YouGotDataDelegate != null && __ISDNPhone_SinkHelper.m_YouGotDataDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_YouGotDataDelegate != null && sinkHelper.m_YouGotDataDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -1198,12 +1197,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_DebuggingMessageDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_DebuggingMessageDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -1218,25 +1217,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_DebuggingMessageDelegate != null && __ISDNPhone_SinkHelper.m_DebuggingMessageDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_DebuggingMessageDelegate != null && sinkHelper.m_DebuggingMessageDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -1267,12 +1266,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_FilePlaybackStartedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_FilePlaybackStartedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -1287,25 +1286,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_FilePlaybackStartedDelegate != null && __ISDNPhone_SinkHelper.m_FilePlaybackStartedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_FilePlaybackStartedDelegate != null && sinkHelper.m_FilePlaybackStartedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -1336,12 +1335,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_FilePlaybackFinishedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_FilePlaybackFinishedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -1356,25 +1355,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_FilePlaybackFinishedDelegate != null && __ISDNPhone_SinkHelper.m_FilePlaybackFinishedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_FilePlaybackFinishedDelegate != null && sinkHelper.m_FilePlaybackFinishedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -1405,12 +1404,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_FileRecordingStartedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_FileRecordingStartedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -1425,25 +1424,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_FileRecordingStartedDelegate != null && __ISDNPhone_SinkHelper.m_FileRecordingStartedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_FileRecordingStartedDelegate != null && sinkHelper.m_FileRecordingStartedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
@@ -1474,12 +1473,12 @@ namespace ISDNPhoneCtlProject
 					{
 						Init();
 					}
-					__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper = new __ISDNPhone_SinkHelper();
+					__ISDNPhone_SinkHelper sinkHelper = new __ISDNPhone_SinkHelper();
 					int pdwCookie = 0;
-					m_ConnectionPoint.Advise(__ISDNPhone_SinkHelper, out pdwCookie);
-					__ISDNPhone_SinkHelper.m_dwCookie = pdwCookie;
-					__ISDNPhone_SinkHelper.m_FileRecordingStoppedDelegate = value;
-					m_aEventSinkHelpers.Add(__ISDNPhone_SinkHelper);
+					m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
+					sinkHelper.m_dwCookie = pdwCookie;
+					sinkHelper.m_FileRecordingStoppedDelegate = value;
+					m_aEventSinkHelpers.Add(sinkHelper);
 				}
 				finally
 				{
@@ -1494,25 +1493,25 @@ namespace ISDNPhoneCtlProject
 					if (m_aEventSinkHelpers != null)
 					{
 						int count = m_aEventSinkHelpers.Count;
-						int num = 0;
-						if (num < count)
+						int index = 0;
+						if (index < count)
 						{
-							__ISDNPhone_SinkHelper __ISDNPhone_SinkHelper;
+							__ISDNPhone_SinkHelper sinkHelper;
 							while (true)
 							{
-								__ISDNPhone_SinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[num];
-								if (__ISDNPhone_SinkHelper.m_FileRecordingStoppedDelegate != null && __ISDNPhone_SinkHelper.m_FileRecordingStoppedDelegate.Equals(value))
+								sinkHelper = (__ISDNPhone_SinkHelper)m_aEventSinkHelpers[index];
+								if (sinkHelper.m_FileRecordingStoppedDelegate != null && sinkHelper.m_FileRecordingStoppedDelegate.Equals(value))
 								{
 									break;
 								}
-								num++;
-								if (num >= count)
+								index++;
+								if (index >= count)
 								{
 									return;
 								}
 							}
-							m_aEventSinkHelpers.RemoveAt(num);
-							m_ConnectionPoint.Unadvise(__ISDNPhone_SinkHelper.m_dwCookie);
+							m_aEventSinkHelpers.RemoveAt(index);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
 							if (count <= 1)
 							{
 								Marshal.ReleaseComObject(m_ConnectionPoint);
