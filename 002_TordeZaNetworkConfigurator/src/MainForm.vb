@@ -44,8 +44,8 @@ Public Class MainForm
             End If
 
             ' Only the directory of the registry path is used. The file names in it are fixed.
-            Dim configPath As String = $"{New System.IO.FileInfo(NetworkConfigFilePath).DirectoryName}\{"TordeZa-NetworkConfig.xml"}"
-            Dim oldConfigPath As String = $"{New System.IO.FileInfo(NetworkConfigFilePath).DirectoryName}\{"TordeZaNetwork.txt"}"
+            Dim configPath As String = $"{New System.IO.FileInfo(NetworkConfigFilePath).DirectoryName}\{NetworkConfigFileName}"
+            Dim oldConfigPath As String = $"{New System.IO.FileInfo(NetworkConfigFilePath).DirectoryName}\{NetworkConfigOLDFileName}"
 
             'Default User Config erstellen !
             If Not IO.File.Exists(configPath) AndAlso Not IO.File.Exists(oldConfigPath) Then
@@ -61,8 +61,7 @@ Public Class MainForm
                     })
                 SetNetworkConfiguration(New System.IO.FileInfo(NetworkConfigFilePath).DirectoryName, networkconfig.ToArray)
             End If
-            Dim configPath2 As String = New System.IO.FileInfo(NetworkConfigFilePath).DirectoryName
-            users = GetNetworkConfiguration(configPath2)
+            users = GetNetworkConfiguration(New System.IO.FileInfo(NetworkConfigFilePath).DirectoryName)
             LoadUsers(users)
         Catch abortEx As Threading.ThreadAbortException
             'nothing
