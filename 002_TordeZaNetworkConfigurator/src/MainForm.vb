@@ -71,7 +71,7 @@ Public Class MainForm
     End Sub
 
 
-    Private Sub SimpleButton1_Click(sender As Object, e As EventArgs) Handles SpeichernToolStripButton.Click
+    Private Sub SpeichernToolStripButton_Click(sender As Object, e As EventArgs) Handles SpeichernToolStripButton.Click
         SaveConfig()
         ' This is shown only if SaveConfig returned without an exception.
         MsgBox("Gespeichert !")
