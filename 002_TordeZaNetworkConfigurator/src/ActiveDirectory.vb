@@ -569,9 +569,9 @@ Public Class ActiveDirectory
             If Comment2.IsNotEmpty Then
                 ' No word boundary precedes "IP", so a key ending in IP, such as "MyIP", also
                 ' matches.
-                Dim ìpMatch As Match = Regex.Match(Comment2, "IP\s*(=|:)\s*(""|')(?'TAPI'[^""']+)(""|')")
-                If ìpMatch.Success Then
-                    Return ìpMatch.Groups("TAPI").Value
+                Dim ipMatch As Match = Regex.Match(Comment2, "IP\s*(=|:)\s*(""|')(?'TAPI'[^""']+)(""|')")
+                If ipMatch.Success Then
+                    Return ipMatch.Groups("TAPI").Value
                 End If
             End If
             Return ""
