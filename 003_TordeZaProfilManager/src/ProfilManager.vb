@@ -182,7 +182,7 @@ Public Class ProfilManager
             If Not IO.File.Exists(pathConfigBasic) Then File.Copy(pathConfig, pathConfigBasic)
 
             'Save current config into the current profile
-            If Not GetCurrentProfile.ToString.ToLower = "standard" Then
+            If Not GetCurrentProfile.ToLower = "standard" Then
                 ' The switch is about to overwrite config.xml, so any changes made in the phone
                 ' are first saved back to the active profile's file. Standard is skipped because
                 ' it lives in its own file and is only copied from.
@@ -265,12 +265,12 @@ Public Class ProfilManager
                         If kvp.Value.ToString.StartsWith("NET") Then
                             Dim networkInterfaceName As String = kvp.Value.ToString.Substring(4).Split(",")(0)
                             If networkInterfaceName <> "ALL" Then
-                                Dim networkInterfaceIP As String = kvp.Value.ToString.Substring(4).Split(",").ElementAtOrDefault(1)
+                                Dim gatewayIP As String = kvp.Value.ToString.Substring(4).Split(",").ElementAtOrDefault(1)
                                 For Each nic As System.Net.NetworkInformation.NetworkInterface In System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
                                     If nic.Name.ToLower = networkInterfaceName.ToLower Then
                                         ' Only the first gateway address of the interface is
                                         ' compared.
-                                        If nic.GetIPProperties.GatewayAddresses.Count > 0 AndAlso nic.GetIPProperties.GatewayAddresses(0).Address.ToString = networkInterfaceIP Then
+                                        If nic.GetIPProperties.GatewayAddresses.Count > 0 AndAlso nic.GetIPProperties.GatewayAddresses(0).Address.ToString = gatewayIP Then
                                             selectedProfile = kvp.Key
                                             Exit For
                                         End If
