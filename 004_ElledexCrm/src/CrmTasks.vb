@@ -136,22 +136,22 @@ Public Class CrmTasks
     ''' <summary>
     ''' SPLA is passed on only on the V4 path.
     ''' </summary>
-    Public Sub New(ByVal CRM_URL As String, CRM_Domain As String, CRM_Organisation As String, SPLA__1 As Boolean)
+    Public Sub New(ByVal CRM_URL As String, CRM_Domain As String, CRM_Organisation As String, CRM_SPLA As Boolean)
         CRMURL = CRM_URL
         CRMUser = ""
         CRMPass = ""
         _CRMDomain = CRM_Domain
         _CRMOrganisation = CRM_Organisation
-        spla = SPLA__1
+        spla = CRM_SPLA
     End Sub
 
-    Public Sub New(ByVal CRM_URL As String, CRM_Domain As String, ByVal CRM_User As String, ByVal CRM_Pass As String, CRM_Organisation As String, SPLA__1 As Boolean)
+    Public Sub New(ByVal CRM_URL As String, CRM_Domain As String, ByVal CRM_User As String, ByVal CRM_Pass As String, CRM_Organisation As String, CRM_SPLA As Boolean)
         CRMURL = CRM_URL
         CRMUser = CRM_User
         CRMPass = CRM_Pass
         _CRMDomain = CRM_Domain
         _CRMOrganisation = CRM_Organisation
-        spla = SPLA__1
+        spla = CRM_SPLA
     End Sub
 
     Public Property AlternateMethod() As Boolean
@@ -171,7 +171,7 @@ Public Class CrmTasks
         RaiseEvent AuthentificationError()
     End Sub
 
-    Private Sub _crm_AuthentificationErrorV5() Handles _crmV6.AuthentificationError
+    Private Sub _crm_AuthentificationErrorV6() Handles _crmV6.AuthentificationError
         RaiseEvent AuthentificationError()
     End Sub
 
