@@ -86,11 +86,11 @@ Friend Class CrmTasksLibaryV4
                         Dim disco As New CrmSdk.Discovery.CrmDiscoveryService()
                         disco.Url = m_Server & "/mscrmservices/2007/SPLA/CrmDiscoveryservice.asmx"
 
-                        Dim request__1 As New CrmSdk.Discovery.RetrieveCrmTicketRequest()
-                        request__1.OrganizationName = m_Organisation
-                        request__1.UserId = m_User
-                        request__1.Password = m_Pass
-                        Dim response As CrmSdk.Discovery.RetrieveCrmTicketResponse = DirectCast(disco.Execute(request__1), CrmSdk.Discovery.RetrieveCrmTicketResponse)
+                        Dim ticketRequest As New CrmSdk.Discovery.RetrieveCrmTicketRequest()
+                        ticketRequest.OrganizationName = m_Organisation
+                        ticketRequest.UserId = m_User
+                        ticketRequest.Password = m_Pass
+                        Dim response As CrmSdk.Discovery.RetrieveCrmTicketResponse = DirectCast(disco.Execute(ticketRequest), CrmSdk.Discovery.RetrieveCrmTicketResponse)
                         token.CrmTicket = response.CrmTicket
                         token.AuthenticationType = 2
                     Else
@@ -204,11 +204,11 @@ Friend Class CrmTasksLibaryV4
                 Dim disco As New CrmSdk.Discovery.CrmDiscoveryService()
                 disco.Url = m_Server & "/mscrmservices/2007/SPLA/CrmDiscoveryservice.asmx"
 
-                Dim request__1 As New CrmSdk.Discovery.RetrieveCrmTicketRequest()
-                request__1.OrganizationName = m_Organisation
-                request__1.UserId = m_User
-                request__1.Password = m_Pass
-                Dim response As CrmSdk.Discovery.RetrieveCrmTicketResponse = DirectCast(disco.Execute(request__1), CrmSdk.Discovery.RetrieveCrmTicketResponse)
+                Dim ticketRequest As New CrmSdk.Discovery.RetrieveCrmTicketRequest()
+                ticketRequest.OrganizationName = m_Organisation
+                ticketRequest.UserId = m_User
+                ticketRequest.Password = m_Pass
+                Dim response As CrmSdk.Discovery.RetrieveCrmTicketResponse = DirectCast(disco.Execute(ticketRequest), CrmSdk.Discovery.RetrieveCrmTicketResponse)
                 token.CrmTicket = response.CrmTicket
                 token.AuthenticationType = 2
             End If
