@@ -480,27 +480,27 @@ Friend Class CrmTasksLibaryV4
     ''' <remarks></remarks>
     Friend Function SearchAccountGUID(GUID As String) As DataTable
         'Erstellen der Spaltenarray
-        Dim PhoneCall As New Crm4Sdk.ColumnSet
+        Dim columns As New Crm4Sdk.ColumnSet
         ' Spaltenfilterung im Resultat nach Attribute name
-        PhoneCall.Attributes = {"name", "accountid"}
+        columns.Attributes = {"name", "accountid"}
 
         'Der Filter und der Wert wird hier festgelegt
-        Dim test As New Crm4Sdk.ConditionExpression
-        test.AttributeName = "accountid"
-        test.Operator = Crm4Sdk.ConditionOperator.Equal
-        test.Values = {GUID}
+        Dim condition As New Crm4Sdk.ConditionExpression
+        condition.AttributeName = "accountid"
+        condition.Operator = Crm4Sdk.ConditionOperator.Equal
+        condition.Values = {GUID}
 
         ' Erstellen der Filterarray
         Dim filter As New Crm4Sdk.FilterExpression
         ' Ausfüllen Filterarray
-        filter.Conditions = {test}
+        filter.Conditions = {condition}
 
         ' Eine hohere Array die Such-Parameter enteält
         Dim accountExpression As New Crm4Sdk.QueryExpression
         ' Info über Art der Anfrage einspeisen
         accountExpression.EntityName = Crm4Sdk.EntityName.account.ToString
         ' Einspeisen der Spaltenfilterung
-        accountExpression.ColumnSet = PhoneCall
+        accountExpression.ColumnSet = columns
         ' Einspeisen des Filters
         accountExpression.Criteria = filter
 
@@ -527,38 +527,38 @@ Friend Class CrmTasksLibaryV4
     ''' <remarks></remarks>
     Friend Function searchContactGUID(GUID As String) As DataTable
         'Erstellen der Spaltenarray
-        Dim PhoneCall As New Crm4Sdk.ColumnSet
+        Dim columns As New Crm4Sdk.ColumnSet
         ' Spaltenfilterung im Resultat nach Attribute name
-        PhoneCall.Attributes = {"fullname", "contactid"}
+        columns.Attributes = {"fullname", "contactid"}
 
         'Der Filter und der Wert wird hier festgelegt
-        Dim test As New Crm4Sdk.ConditionExpression
-        test.AttributeName = "contactid"
-        test.Operator = Crm4Sdk.ConditionOperator.Equal
-        test.Values = {GUID}
+        Dim condition As New Crm4Sdk.ConditionExpression
+        condition.AttributeName = "contactid"
+        condition.Operator = Crm4Sdk.ConditionOperator.Equal
+        condition.Values = {GUID}
 
         ' Erstellen der Filterarray
         Dim filter As New Crm4Sdk.FilterExpression
         ' Ausfüllen Filterarray
-        filter.Conditions = {test}
+        filter.Conditions = {condition}
 
         ' Eine hohere Array die Such-Parameter enteält
-        Dim accountExpression As New Crm4Sdk.QueryExpression
+        Dim contactExpression As New Crm4Sdk.QueryExpression
         ' Info über Art der Anfrage einspeisen
-        accountExpression.EntityName = Crm4Sdk.EntityName.contact.ToString
+        contactExpression.EntityName = Crm4Sdk.EntityName.contact.ToString
         ' Einspeisen der Spaltenfilterung
-        accountExpression.ColumnSet = PhoneCall
+        contactExpression.ColumnSet = columns
         ' Einspeisen des Filters
-        accountExpression.Criteria = filter
+        contactExpression.Criteria = filter
 
         ' Verschicken der Anfrage
         Dim dTable As New DataTable
         dTable.Columns.Add("Type")
         dTable.Columns.Add("Name")
         dTable.Columns.Add("GUID")
-        Dim results As Crm4Sdk.BusinessEntityCollection = _CrmService.RetrieveMultiple(accountExpression)
-        For Each acc As Crm4Sdk.contact In results.BusinessEntities
-            dTable.Rows.Add(New String() {"Kontakt", acc.fullname, acc.contactid.Value.ToString})
+        Dim results As Crm4Sdk.BusinessEntityCollection = _CrmService.RetrieveMultiple(contactExpression)
+        For Each contact As Crm4Sdk.contact In results.BusinessEntities
+            dTable.Rows.Add(New String() {"Kontakt", contact.fullname, contact.contactid.Value.ToString})
         Next
         Return dTable
 
@@ -573,30 +573,30 @@ Friend Class CrmTasksLibaryV4
     ''' <remarks></remarks>
     Friend Function SearchPhonecallGUID(GUID As String) As DataTable
         'Das Array enthält die Spalte, die während der Abfrage arbeiten, beginnen mit 0
-        Dim PhoneCall As New Crm4Sdk.ColumnSet
-        Dim PhoneCall2 As New Crm4Sdk.ColumnSet
-        PhoneCall.Attributes = {"scheduledend", "activityid", "subject", "directioncode", "phonenumber", "actualdurationminutes", "scheduledend", "description"}
-        PhoneCall2.Attributes = {"scheduledend", "activityid", "subject", "directioncode", "phonenumber", "actualdurationminutes", "scheduledend", "description"}
+        Dim columns As New Crm4Sdk.ColumnSet
+        Dim columns2 As New Crm4Sdk.ColumnSet
+        columns.Attributes = {"scheduledend", "activityid", "subject", "directioncode", "phonenumber", "actualdurationminutes", "scheduledend", "description"}
+        columns2.Attributes = {"scheduledend", "activityid", "subject", "directioncode", "phonenumber", "actualdurationminutes", "scheduledend", "description"}
 
         ' Filter festlegen, alle Resultate mit Wert GUID in Spalte ActivityId
-        Dim test As New Crm4Sdk.ConditionExpression
-        test.AttributeName = "activityid"
-        test.Operator = Crm4Sdk.ConditionOperator.Like
-        test.Values = {GUID}
+        Dim condition As New Crm4Sdk.ConditionExpression
+        condition.AttributeName = "activityid"
+        condition.Operator = Crm4Sdk.ConditionOperator.Like
+        condition.Values = {GUID}
 
         ' Zuweisung des Filters zu Filterarray
         Dim filter As New Crm4Sdk.FilterExpression
         Dim filter2 As New Crm4Sdk.FilterExpression
-        filter.Conditions = {test}
-        filter2.Conditions = {test}
+        filter.Conditions = {condition}
+        filter2.Conditions = {condition}
 
         ' Erstellen der Anfrage
-        Dim accountExpression As New Crm4Sdk.QueryExpression
-        accountExpression.EntityName = Crm4Sdk.EntityName.phonecall.ToString ' Sprache Entities (Tabellen)
-        accountExpression.ColumnSet = PhoneCall ' Einbindung Spaltenfilter
-        accountExpression.Criteria = filter ' Einbindung Zellenlilter
+        Dim phonecallExpression As New Crm4Sdk.QueryExpression
+        phonecallExpression.EntityName = Crm4Sdk.EntityName.phonecall.ToString ' Sprache Entities (Tabellen)
+        phonecallExpression.ColumnSet = columns ' Einbindung Spaltenfilter
+        phonecallExpression.Criteria = filter ' Einbindung Zellenlilter
 
-        Dim results As Crm4Sdk.BusinessEntityCollection = _CrmService.RetrieveMultiple(accountExpression)
+        Dim results As Crm4Sdk.BusinessEntityCollection = _CrmService.RetrieveMultiple(phonecallExpression)
 
         Dim dtable As New DataTable
         dtable.Columns.Add("GUID")
@@ -658,14 +658,14 @@ Friend Class CrmTasksLibaryV4
     Friend Function GetContactType(guid As String) As ContactType
         ' Contacts are checked before accounts, and the comparison ignores case. ContactType.none
         ' means neither search matched.
-        For Each acc As DataRow In searchContactGUID(guid).Rows
-            If acc("GUID").ToString.ToLower = guid.ToLower Then
+        For Each row As DataRow In searchContactGUID(guid).Rows
+            If row("GUID").ToString.ToLower = guid.ToLower Then
                 Return ContactType.Contact
             End If
         Next
 
-        For Each acc As DataRow In SearchAccountGUID(guid).Rows
-            If acc("GUID").ToString.ToLower = guid.ToLower Then
+        For Each row As DataRow In SearchAccountGUID(guid).Rows
+            If row("GUID").ToString.ToLower = guid.ToLower Then
                 Return ContactType.Account
             End If
         Next
@@ -681,24 +681,23 @@ Friend Class CrmTasksLibaryV4
             RaiseEvent AuthentificationError()
             Return Nothing
         End If
-        Dim ColumnSet As New Crm4Sdk.ColumnSet
-        ColumnSet.Attributes = {"fullname", "contactid", "telephone1", "telephone2", "telephone3", "mobilephone", "address1_telephone1", "address1_telephone2", "address1_telephone3", "address2_telephone1", "address2_telephone2", "address2_telephone3", "parentcustomerid", "address1_name"}
+        Dim columns As New Crm4Sdk.ColumnSet
+        columns.Attributes = {"fullname", "contactid", "telephone1", "telephone2", "telephone3", "mobilephone", "address1_telephone1", "address1_telephone2", "address1_telephone3", "address2_telephone1", "address2_telephone2", "address2_telephone3", "parentcustomerid", "address1_name"}
 
-        Dim pcExpression As New Crm4Sdk.QueryExpression
-        pcExpression.EntityName = Crm4Sdk.EntityName.contact.ToString
-        pcExpression.ColumnSet = ColumnSet
-        Dim results As Crm4Sdk.BusinessEntityCollection = _CrmService.RetrieveMultiple(pcExpression)
-        Return results
+        Dim contactExpression As New Crm4Sdk.QueryExpression
+        contactExpression.EntityName = Crm4Sdk.EntityName.contact.ToString
+        contactExpression.ColumnSet = columns
+        Return _CrmService.RetrieveMultiple(contactExpression)
     End Function
 
     Friend Function GetAllAcounts() As Crm4Sdk.BusinessEntityCollection
-        Dim pcExpression As New Crm4Sdk.QueryExpression
-        Dim ColumnSet As New Crm4Sdk.ColumnSet
-        ColumnSet.Attributes = {"name", "accountid", "telephone1", "telephone2", "telephone3"}
-        pcExpression.EntityName = Crm4Sdk.EntityName.account.ToString
-        pcExpression.ColumnSet = ColumnSet
+        Dim accountExpression As New Crm4Sdk.QueryExpression
+        Dim columns As New Crm4Sdk.ColumnSet
+        columns.Attributes = {"name", "accountid", "telephone1", "telephone2", "telephone3"}
+        accountExpression.EntityName = Crm4Sdk.EntityName.account.ToString
+        accountExpression.ColumnSet = columns
 
-        Return _CrmService.RetrieveMultiple(pcExpression)
+        Return _CrmService.RetrieveMultiple(accountExpression)
     End Function
 
     Friend Function GetAllConntactsAccountsToDataTable(Optional bgdworker As System.ComponentModel.BackgroundWorker = Nothing) As DataTable
