@@ -302,9 +302,7 @@ Friend Class CrmTasksLibaryV3
             newCRMContact.telephone2 = contact.TelephoneNumber
         End If
 
-        Dim newContactGuid As Guid
-        newContactGuid = _CrmService.Create(newCRMContact)
-        Return newContactGuid.ToString
+        Return _CrmService.Create(newCRMContact).ToString
 
     End Function
 
@@ -361,7 +359,6 @@ Friend Class CrmTasksLibaryV3
                 user.partyid.Value = New Guid(m_Userid)
             End If
 
-            Dim newPCallGUID As Guid
             ' directioncode True means outgoing. Then the contact is the called party (to) and the
             ' user is the caller (from). For incoming calls the two are swapped.
             If callData.Calldirection = True Then 'outgoing
@@ -372,8 +369,7 @@ Friend Class CrmTasksLibaryV3
                 SetPhoneCallFields(pCall, user, contact)
             End If
 
-            newPCallGUID = _CrmService.Create(pCall)
-            Return newPCallGUID.ToString
+            Return _CrmService.Create(pCall).ToString
         Catch ex As Exception
             ' Any failure, including a malformed GUID, is reported only as an empty string.
             Return ""
@@ -456,21 +452,21 @@ Friend Class CrmTasksLibaryV3
         Query.EntityName = CrmSdk.EntityName.contact.ToString
         Query.ColumnSet = cSet
         Query.Criteria = filter
-        Dim datatable As New DataTable
-        datatable.Columns.Add("Type")
-        datatable.Columns.Add("Name")
-        datatable.Columns.Add("GUID")
+        Dim resultDataTable As New DataTable
+        resultDataTable.Columns.Add("Type")
+        resultDataTable.Columns.Add("Name")
+        resultDataTable.Columns.Add("GUID")
         Dim Results As CrmSdk.BusinessEntityCollection
         Results = _CrmService.RetrieveMultiple(Query)
         For Each oneContact As CrmSdk.contact In Results.BusinessEntities
-            Dim Row As String() = New String(datatable.Columns.Count - 1) {}
+            Dim Row As String() = New String(resultDataTable.Columns.Count - 1) {}
             Row(0) = "Kontakt"
             Row(1) = oneContact.fullname
             Row(2) = oneContact.contactid.Value.ToString
-            datatable.Rows.Add(Row)
+            resultDataTable.Rows.Add(Row)
         Next
 
-        Return datatable
+        Return resultDataTable
 
     End Function
 
@@ -495,17 +491,17 @@ Friend Class CrmTasksLibaryV3
         Dim Results As CrmSdk.BusinessEntityCollection
         Results = _CrmService.RetrieveMultiple(Query)
         Dim pCResult As CrmSdk.phonecall
-        Dim datatable As New DataTable
+        Dim resultDataTable As New DataTable
 
-        datatable.Columns.Add("GUID")
-        datatable.Columns.Add("Ausgehend")
-        datatable.Columns.Add("Dauer")
-        datatable.Columns.Add("Description")
-        datatable.Columns.Add("Subject")
-        datatable.Columns.Add("Nummer")
-        datatable.Columns.Add("Anrufzeit")
+        resultDataTable.Columns.Add("GUID")
+        resultDataTable.Columns.Add("Ausgehend")
+        resultDataTable.Columns.Add("Dauer")
+        resultDataTable.Columns.Add("Description")
+        resultDataTable.Columns.Add("Subject")
+        resultDataTable.Columns.Add("Nummer")
+        resultDataTable.Columns.Add("Anrufzeit")
         For Each pCResult In Results.BusinessEntities
-            Dim Row As String() = New String(datatable.Columns.Count - 1) {}
+            Dim Row As String() = New String(resultDataTable.Columns.Count - 1) {}
             ' Each field is read in its own Try, so a missing attribute leaves only that cell
             ' Nothing and keeps the row.
             Try
@@ -539,9 +535,9 @@ Friend Class CrmTasksLibaryV3
                 Row(6) = pCResult.scheduledend.Value.ToString
             Catch
             End Try
-            datatable.Rows.Add(Row)
+            resultDataTable.Rows.Add(Row)
         Next
-        Return datatable
+        Return resultDataTable
     End Function
 
     ''' <summary>
@@ -561,10 +557,8 @@ Friend Class CrmTasksLibaryV3
         Dim Query As New CrmSdk.QueryExpression
         Query.EntityName = CrmSdk.EntityName.contact.ToString
         Query.ColumnSet = cSet
-        Dim results As CrmSdk.BusinessEntityCollection
 
-        results = _CrmService.RetrieveMultiple(Query) 'Unbegrenzt
-        Return results
+        Return _CrmService.RetrieveMultiple(Query) 'Unbegrenzt
     End Function
 
 
@@ -579,9 +573,7 @@ Friend Class CrmTasksLibaryV3
         cSet.Attributes = New String() {"name", "accountid", "telephone1", "telephone2", "telephone3"}
         Query.EntityName = CrmSdk.EntityName.account.ToString
         Query.ColumnSet = cSet
-        Dim Results As CrmSdk.BusinessEntityCollection
-        Results = _CrmService.RetrieveMultiple(Query)
-        Return Results
+        Return _CrmService.RetrieveMultiple(Query)
     End Function
 
     Friend Function GetAllConntactsAccountsToDataTable(Optional ByVal bgdworker As BackgroundWorker = Nothing)
