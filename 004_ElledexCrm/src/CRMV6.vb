@@ -96,13 +96,13 @@ Public Class CRMV6
                 pCallCol(0).Id.ToString() <> phoneCallGuid OrElse _
                 contactCol Is Nothing OrElse _
                 contactCol.Entities.Count < 1) Then Return
-            Dim sComingCall = DirectCast(pCallCol(0), PhoneCall)
+            Dim storedCall = DirectCast(pCallCol(0), PhoneCall)
             Dim pCallUpdate = New PhoneCall
             pCallUpdate.ActivityId = New Guid(phoneCallGuid)
             ' DirectionCode True marks an outgoing call, so the contact is the recipient (To); on
             ' an incoming call the contact is the sender (From). A null DirectionCode throws here,
             ' and the Catch below turns that into no update.
-            If sComingCall.DirectionCode.Value Then
+            If storedCall.DirectionCode.Value Then
                 pCallUpdate.[To] = ConvertEntityCollectionToActivityPartyArray(contactCol)
             Else
                 pCallUpdate.From = ConvertEntityCollectionToActivityPartyArray(contactCol)
@@ -122,7 +122,6 @@ Public Class CRMV6
             Return Nothing
         End If
 
-        Dim retval As String
         Dim crmContact As New Contact
         With crmContact
             .FirstName = contact.Firstname
@@ -153,8 +152,7 @@ Public Class CRMV6
 
         Try
 
-            retval = CRMService.Create(crmContact).ToString()
-            Return retval
+            Return CRMService.Create(crmContact).ToString()
         Catch ex As Exception
             MsgBox(My.Resources.LanguageStrings.serverUnavaliable)
         End Try
@@ -273,9 +271,7 @@ Public Class CRMV6
                 SetPhoneCallFields(phoneCall, caller, called)
             End If
 
-            Dim pCallGuid As String
-            pCallGuid = CRMService.Create(phoneCall).ToString()
-            Return pCallGuid
+            Return CRMService.Create(phoneCall).ToString()
         Catch
         End Try
 
@@ -325,8 +321,7 @@ Public Class CRMV6
             .Criteria = filter
         End With
 
-        Dim col As EntityCollection = CRMService.RetrieveMultiple(query)
-        Return col
+        Return CRMService.RetrieveMultiple(query)
     End Function
     Friend Function SearchContactGUID(GUID As String) As EntityCollection
         If CRMService Is Nothing Then
@@ -358,8 +353,7 @@ Public Class CRMV6
             .Criteria = filter
         End With
 
-        Dim col As EntityCollection = CRMService.RetrieveMultiple(query)
-        Return col
+        Return CRMService.RetrieveMultiple(query)
     End Function
 
     Friend Function SearchPhoneCallGUID(GUID As String) As EntityCollection
@@ -394,8 +388,7 @@ Public Class CRMV6
             .Criteria = filter
         End With
 
-        Dim col As EntityCollection = CRMService.RetrieveMultiple(query)
-        Return col
+        Return CRMService.RetrieveMultiple(query)
     End Function
 
     Friend Function GetAllContacts() As EntityCollection
@@ -427,8 +420,7 @@ Public Class CRMV6
             .ColumnSet = cols
         End With
 
-        Dim col As EntityCollection = CRMService.RetrieveMultiple(query)
-        Return col
+        Return CRMService.RetrieveMultiple(query)
     End Function
 
     Friend Function GetAllAcounts() As EntityCollection
@@ -450,8 +442,7 @@ Public Class CRMV6
             .ColumnSet = cols
         End With
 
-        Dim col = CRMService.RetrieveMultiple(query)
-        Return col
+        Return CRMService.RetrieveMultiple(query)
     End Function
 
     ''' <summary>
@@ -474,7 +465,7 @@ Public Class CRMV6
         Dim accounts As EntityCollection = GetAllAcounts()
         Dim contacts As EntityCollection = GetAllContacts()
         Dim compContacts As EntityCollection = New EntityCollection
-        Dim dataTable As DataTable
+        Dim resultDataTable As DataTable
         Dim totalrows As Integer
 
         ' Needs a connected service. With none, contacts and accounts are Nothing and this loop
@@ -504,14 +495,14 @@ Public Class CRMV6
             accounts.Entities.Remove(c)
         Next
 
-        dataTable = New DataTable
-        dataTable.Columns.Add("CRMID", GetType(String))
-        dataTable.Columns.Add("Fullname", GetType(String))
-        dataTable.Columns.Add("Companyname", GetType(String))
+        resultDataTable = New DataTable
+        resultDataTable.Columns.Add("CRMID", GetType(String))
+        resultDataTable.Columns.Add("Fullname", GetType(String))
+        resultDataTable.Columns.Add("Companyname", GetType(String))
         ' This gives 15 columns: CRMID, Fullname, Companyname and NUMBER_2 to NUMBER_13. Row index
         ' 3 fills NUMBER_2 and index 12 fills NUMBER_11, so NUMBER_12 and NUMBER_13 stay empty.
         For i = 2 To 13
-            dataTable.Columns.Add("NUMBER_" & i, GetType(String))
+            resultDataTable.Columns.Add("NUMBER_" & i, GetType(String))
         Next
         totalrows = 0
         Try
@@ -521,7 +512,7 @@ Public Class CRMV6
                 Try
                     ' The row array is sized to the column count. Unset entries are Nothing and
                     ' are stored as DBNull.
-                    Dim row = New String(dataTable.Columns.Count - 1) {}
+                    Dim row = New String(resultDataTable.Columns.Count - 1) {}
                     ' An account or contact whose id or fields throw is skipped by the inner
                     ' Catch. The remaining rows are still added.
                     row(0) = account.AccountId.Value.ToString()
@@ -530,7 +521,7 @@ Public Class CRMV6
                     row(3) = account.Telephone1
                     row(4) = account.Telephone2
                     row(5) = account.Telephone3
-                    dataTable.Rows.Add(row)
+                    resultDataTable.Rows.Add(row)
                     totalrows = totalrows + 1
                     ' The progress value is the running row count, and the percent argument is
                     ' always 0. The row is already added before this call, so when the worker is
@@ -548,7 +539,7 @@ Public Class CRMV6
             For Each contact As Contact In contacts.Entities
 
                 Try
-                    Dim row = New String(dataTable.Columns.Count - 1) {}
+                    Dim row = New String(resultDataTable.Columns.Count - 1) {}
                     row(0) = contact.ContactId.Value.ToString()
                     row(1) = contact.FullName
 
@@ -574,7 +565,7 @@ Public Class CRMV6
                     row(10) = contact.Address2_Telephone1
                     row(11) = contact.Address2_Telephone2
                     row(12) = contact.Address2_Telephone3
-                    dataTable.Rows.Add(row)
+                    resultDataTable.Rows.Add(row)
                     totalrows = totalrows + 1
                     bgdworker.ReportProgress(0, totalrows)
                 Catch ex As Exception
@@ -585,8 +576,8 @@ Public Class CRMV6
 
         End Try
 
-        dataTable.TableName = "CRMContactsAccounts"
-        Return dataTable
+        resultDataTable.TableName = "CRMContactsAccounts"
+        Return resultDataTable
 
 
     End Function
