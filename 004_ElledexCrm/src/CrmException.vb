@@ -68,9 +68,9 @@ Public Class CRMException
 
 
     Public Shared Function ListOfString2TXT(lst As List(Of String)) As Boolean
-        Dim fiTXT2LST As New IO.FileInfo(exceptionFilePath)
+        Dim logFile As New IO.FileInfo(exceptionFilePath)
         ' If the folder is missing, nothing is written and False is returned.
-        If fiTXT2LST.Directory.Exists Then
+        If logFile.Directory.Exists Then
             IO.File.WriteAllLines(exceptionFilePath, lst.ToArray(), System.Text.Encoding.Default)
             Return True
         End If
