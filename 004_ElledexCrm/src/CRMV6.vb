@@ -553,7 +553,7 @@ Public Class CRMV6
                         row(2) = contact.Address1_Name
 
                     Catch ex As Exception
-                        Throw New Exception(ex.Message.ToString(), ex.InnerException)
+                        Throw New Exception(ex.Message, ex.InnerException)
                     End Try
                     row(3) = contact.Telephone1
                     row(4) = contact.Telephone2

@@ -277,8 +277,6 @@ Public Class ContactItem
     End Sub
 
     Private Function GenerateContactID() As String
-        Dim s As String
-        s = DateTime.Now.Ticks.ToString
-        Return s
+        Return DateTime.Now.Ticks.ToString
     End Function
 End Class

@@ -643,7 +643,7 @@ Friend Class CrmTasksLibaryV3
                     Catch ex As Exception
                         ' Any other failure is rethrown into the per-contact Catch, so that
                         ' contact is skipped entirely.
-                        Throw New System.Exception(ex.Message.ToString, ex.InnerException)
+                        Throw New System.Exception(ex.Message, ex.InnerException)
                     End Try
 
                     row(3) = oneContact.telephone1

@@ -753,7 +753,7 @@ Friend Class CrmTasksLibaryV4
                     Catch ex As Exception
                         ' Any other error is rethrown, and the row-level Catch below then skips
                         ' this contact.
-                        Throw New Exception(ex.Message.ToString, ex.InnerException)
+                        Throw New Exception(ex.Message, ex.InnerException)
                     End Try
                     a(3) = contact.telephone1
                     a(4) = contact.telephone2
