@@ -413,40 +413,40 @@ Friend Class CrmTasksLibaryV4
             pCall.description = callData.Description
 
 
-            Dim contactId As Crm4Sdk.activityparty = Nothing
+            Dim contact As Crm4Sdk.activityparty = Nothing
             ' An empty ContactGuid creates the call without a contact party. A GUID found neither
             ' as contact nor as account returns Nothing, and no call is created.
             If Not callData.ContactGuid = "" Then
-                contactId = New Crm4Sdk.activityparty
-                contactId.partyid = New Crm4Sdk.Lookup
-                contactId.partyid.Value = New Guid(callData.ContactGuid)
+                contact = New Crm4Sdk.activityparty
+                contact.partyid = New Crm4Sdk.Lookup
+                contact.partyid.Value = New Guid(callData.ContactGuid)
 
                 ' This costs up to two server queries, contacts first.
                 Select Case GetContactType(callData.ContactGuid)
                     Case ContactType.Account
-                        contactId.partyid.type = Crm4Sdk.EntityName.account.ToString
+                        contact.partyid.type = Crm4Sdk.EntityName.account.ToString
                     Case ContactType.Contact
-                        contactId.partyid.type = Crm4Sdk.EntityName.contact.ToString
+                        contact.partyid.type = Crm4Sdk.EntityName.contact.ToString
                     Case ContactType.none
                         Return Nothing
                 End Select
 
             End If
 
-            Dim userId As Crm4Sdk.activityparty = Nothing
+            Dim user As Crm4Sdk.activityparty = Nothing
             If Not m_Userid = "" Then
-                userId = New Crm4Sdk.activityparty
-                userId.partyid = New Crm4Sdk.Lookup
-                userId.partyid.type = Crm4Sdk.EntityName.systemuser.ToString
-                userId.partyid.Value = New Guid(m_Userid)
+                user = New Crm4Sdk.activityparty
+                user.partyid = New Crm4Sdk.Lookup
+                user.partyid.type = Crm4Sdk.EntityName.systemuser.ToString
+                user.partyid.Value = New Guid(m_Userid)
             End If
 
             ' On an outgoing call the contact goes into "to" and the user into "from"; otherwise
             ' they swap. A Nothing party leaves its field unset.
             If callData.Calldirection Then
-                SetPhoneCallFields(pCall, contactId, userId)
+                SetPhoneCallFields(pCall, contact, user)
             Else
-                SetPhoneCallFields(pCall, userId, contactId)
+                SetPhoneCallFields(pCall, user, contact)
             End If
             Return _CrmService.Create(pCall).ToString
 
