@@ -14,6 +14,10 @@ Imports TordeZa.My.Resources
 Imports System.Threading
 
 
+''' <summary>
+''' The making of frmMain: its constructor with the visual styles, the line's retry and restart
+''' timers, the Outlook connector, the worker, the search window and the update timer.
+''' </summary>
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 

@@ -1,3 +1,7 @@
+''' <summary>
+''' Controls of frmMain's additional settings and contact settings tabs, the configuration data set,
+''' and further controls of the other tabs and of the tray menu (last calls, autostart, support).
+''' </summary>
 Partial Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 

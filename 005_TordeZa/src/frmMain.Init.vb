@@ -10,6 +10,10 @@ Imports TordeZa.My.Resources
 Imports System.Windows.Forms
 
 
+''' <summary>
+''' Setting frmMain up: the translated texts of its controls, the popup's choices, the tab of
+''' the settings window (CRM or Outlook) and the start of the line.
+''' </summary>
 Partial Public Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
 

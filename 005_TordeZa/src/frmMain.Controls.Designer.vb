@@ -1,3 +1,7 @@
+''' <summary>
+''' Controls of frmMain: the tray icon and menu, the settings window's toolbar and tabs, the call
+''' popup, the Outlook folder menu, and the Outlook, licence and display settings.
+''' </summary>
 Partial Class frmMain
 #Region "Windows Form Designer generated code "
     Inherits DevExpress.XtraEditors.XtraForm

@@ -15,6 +15,10 @@ Imports DevExpress.XtraBars.Alerter
 Imports DevExpress.XtraGrid.Views.Grid
 Imports TordeZa.TK
 
+''' <summary>
+''' The life of frmMain: Start (configuration, licence, line) and its reload, the end of the
+''' program, showing and hiding the settings window, and the simulated call.
+''' </summary>
 Partial Class frmMain
     Inherits DevExpress.XtraEditors.XtraForm
     Public Shared fritzboxShowErrors As Boolean
