@@ -64,7 +64,7 @@ Partial Public Class frmMain
             Try
                 ' Only the value "true", in any letter case, turns on the alternate mode; a
                 ' missing, empty or other value leaves it off.
-                If Helper.GetRegValue("UseRDOAlternate").IsNotEmptyOrWhiteSpace AndAlso Helper.GetRegValue("UseRDOAlternate").ToString.ToLower = "true" Then
+                If Helper.GetRegValue("UseRDOAlternate").IsNotEmptyOrWhiteSpace AndAlso Helper.GetRegValue("UseRDOAlternate").ToLower = "true" Then
                     Common.UseRDOAlternate = True
                 Else
                     Common.UseRDOAlternate = False

@@ -171,7 +171,6 @@ Partial Public Class frmMain
         Dim enumValues As Array
         Try
             'Translate FormPositions and FormSpeeds
-            enumValues = [Enum].GetValues(GetType(AlertFormControlBoxPosition))
             enumValues = [Enum].GetValues(GetType(AlertFormDisplaySpeed))
             For Each displaySpeed As AlertFormDisplaySpeed In enumValues
                 ' The item text is the enum member name, so these choices are not translated like

@@ -187,8 +187,8 @@ Partial Class frmMain
 
             lblLicText.Text = GetLicTxt(Config)
             lblVersion.Text = GetVersionTxt()
-            For Each but In AlertControl1.Buttons
-                Select Case but.name
+            For Each button In AlertControl1.Buttons
+                Select Case button.name
                     Case "alertButtonRedirect", "alertButtonCall", "alertButtonCallDrop"
                         ' Call-control buttons stay visible only with TAPI on and neither an
                         ' OpenScape nor a FritzBox object present. This loop only hides buttons;
@@ -196,7 +196,7 @@ Partial Class frmMain
                         If (Not openscape.IsNotNull AndAlso Not fritzbox.IsNotNull) AndAlso Common.Config.AppConfigValues.TAPI Then
 
                         Else
-                            but.Visible = False
+                            button.Visible = False
                         End If
                 End Select
             Next
@@ -261,12 +261,12 @@ Partial Class frmMain
             If Config.CRM = 0 Then
             Else
                 flagCRM = True
-                For Each but As AlertButton In AlertControl1.Buttons
-                    If but.Name = "alertButtonTask" Then
-                        but.Visible = False
-                    ElseIf but.Name = "alertButtonJournal" Then
-                        but.ImageIndex = 0
-                        but.Hint = LanguageStrings.FrmMain_OpenTelephoneAktivity
+                For Each button As AlertButton In AlertControl1.Buttons
+                    If button.Name = "alertButtonTask" Then
+                        button.Visible = False
+                    ElseIf button.Name = "alertButtonJournal" Then
+                        button.ImageIndex = 0
+                        button.Hint = LanguageStrings.FrmMain_OpenTelephoneAktivity
                     End If
                 Next
             End If
@@ -530,27 +530,27 @@ Partial Class frmMain
             ' apply.
             Me.ReloadConfig()
             Me.counter -= 1
-            Dim temp = NumberHelper.GetPureNumber(Me.txtSimulateCall.Text)
-            Me.txtSimulateCall.Text = temp
+            Dim number = NumberHelper.GetPureNumber(Me.txtSimulateCall.Text)
+            Me.txtSimulateCall.Text = number
             ' And binds tighter than Or. An empty number is always refused, and a number shorter
             ' than InternalNumberLength is refused unless InterneRufnummer is set. With a length
             ' of 5, "1234" needs InterneRufnummer.
-            If Len(temp) = 0 Or Len(temp) < Config.AppConfigValues.InternalNumberLength And Not Config.AppConfigValues.InterneRufnummer Then
+            If Len(number) = 0 Or Len(number) < Config.AppConfigValues.InternalNumberLength And Not Config.AppConfigValues.InterneRufnummer Then
                 Extensions.ShowMsgBox(Me, LanguageStrings.FrmMain_NumberCountMin5)
                 Exit Sub
             End If
 
-            Dim temptime As TimeSpan = (Date.Now - lastsimulatedCall.calltime)
+            Dim sinceLastCall As TimeSpan = (Date.Now - lastsimulatedCall.calltime)
             ' Only the last simulated call is kept, so this applies only to the same number twice
             ' in a row within TimeBetweenSameNumberCallsInS seconds. For example, with a 10 s
             ' setting a repeat after 4 s is refused.
-            If lastsimulatedCall.Number = temp AndAlso (temptime.TotalSeconds < Config.AppConfigValues.TimeBetweenSameNumberCallsInS) Then
-                Logging.AddLog(String.Format("SimulateCall - {0}", String.Format(LanguageStrings.SkipSignalizingNumber, temp)), False)
+            If lastsimulatedCall.Number = number AndAlso (sinceLastCall.TotalSeconds < Config.AppConfigValues.TimeBetweenSameNumberCallsInS) Then
+                Logging.AddLog(String.Format("SimulateCall - {0}", String.Format(LanguageStrings.SkipSignalizingNumber, number)), False)
                 Extensions.ShowMsgBox(Me, String.Format(LanguageStrings.FrmMain_SignalizingNumberMaxAllxS, Config.AppConfigValues.TimeBetweenSameNumberCallsInS))
                 Exit Sub
             End If
             ' Simulated as an incoming, connected call.
-            lastsimulatedCall = New CallInfo With {.Number = temp, .calltime = Date.Now, .Out = False, .Connected = True}
+            lastsimulatedCall = New CallInfo With {.Number = number, .calltime = Date.Now, .Out = False, .Connected = True}
             FindNumber(lastsimulatedCall)
         Catch ex As Exception
             Logging.Save(ex, Me, CType(-1, MsgBoxStyle), Nothing)
