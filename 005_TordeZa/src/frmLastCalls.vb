@@ -191,72 +191,72 @@ Public Class frmLastCalls
                 Extensions.ShowMsgBox(Me, "Bitte wählen Sie zuerst EINEN Anruf aus !")
                 Return Nothing
             End If
-            Dim intTempRow As Integer = GridView1.GetSelectedRows(0)
+            Dim rowHandle As Integer = GridView1.GetSelectedRows(0)
 
             ' Negative handles belong to group rows or the auto-filter row, not to data rows.
-            If intTempRow < 0 Then
+            If rowHandle < 0 Then
                 Extensions.ShowMsgBox(Me, "Bitte wählen Sie zuerst EINEN Anruf aus !")
                 Return Nothing
             End If
 
             Dim currentcallinfo As New CallInfo
-            Dim NewRow = GridView1.GetRow(intTempRow)
+            Dim row = GridView1.GetRow(rowHandle)
 
             With currentcallinfo
                 Try
-                    .Number = NewRow.Item("Number")
+                    .Number = row.Item("Number")
                 Catch ex As Exception
                 End Try
                 Try
-                    .Msn = NewRow.Item("Msn")
+                    .Msn = row.Item("Msn")
                 Catch ex As Exception
                 End Try
                 Try
-                    .CallID = NewRow.Item("CallID")
+                    .CallID = row.Item("CallID")
                 Catch ex As Exception
                 End Try
                 Try
-                    .Out = NewRow.Item("Out")
+                    .Out = row.Item("Out")
                 Catch ex As Exception
                 End Try
                 Try
-                    .Intern = NewRow.Item("Intern")
+                    .Intern = row.Item("Intern")
                 Catch ex As Exception
                 End Try
                 Try
-                    .Search = NewRow.Item("Search")
+                    .Search = row.Item("Search")
                 Catch ex As Exception
                 End Try
                 Try
-                    .IndexCount = NewRow.Item("IndexCount")
+                    .IndexCount = row.Item("IndexCount")
                 Catch ex As Exception
                 End Try
                 Try
-                    .CompanySearch = NewRow.Item("CompanySearch")
+                    .CompanySearch = row.Item("CompanySearch")
                 Catch ex As Exception
                 End Try
                 Try
-                    .calltime = NewRow.Item("calltime")
+                    .calltime = row.Item("calltime")
                 Catch ex As Exception
                 End Try
                 Try
-                    .MonitorTxt = NewRow.Item("MonitorTxt")
+                    .MonitorTxt = row.Item("MonitorTxt")
                 Catch ex As Exception
                 End Try
                 Try
-                    .MonitorTitle = NewRow.Item("MonitorTitle")
+                    .MonitorTitle = row.Item("MonitorTitle")
                 Catch ex As Exception
                 End Try
                 Try
-                    .IntCallID = NewRow.Item("IntCallID")
+                    .IntCallID = row.Item("IntCallID")
                 Catch ex As Exception
                 End Try
                 Try
-                    .Duration = NewRow.Item("Duration")
+                    .Duration = row.Item("Duration")
                 Catch ex As Exception
                 End Try
                 Try
-                    .Connected = NewRow.Item("Connected")
+                    .Connected = row.Item("Connected")
                 Catch ex As Exception
                 End Try
             End With
@@ -476,12 +476,12 @@ Public Class frmLastCalls
             Dim workitem = frmMain.worker.Add(newSettings)
             ' The lookup can return Nothing, and then the worker item is returned without contact
             ' changes.
-            Dim Contacts = workitem.FindContact(info)
-            If Contacts.IsNotNull Then
+            Dim candidates = workitem.FindContact(info)
+            If candidates.IsNotNull Then
                 Dim showsearch As Boolean
                 ' The loop stops at the first contact whose name or company differs. Until then,
                 ' an OIContactID is copied only into an item that has none.
-                For Each contact In Contacts
+                For Each contact In candidates
                     If Not workitem.ItemSettings.Contact.FullName = contact.FullName OrElse
                         Not workitem.ItemSettings.Contact.CompanyName = contact.CompanyName Then
                         showsearch = True
