@@ -15,10 +15,10 @@ Public Class frmLogin
     Sub New()
         InitializeComponent()
         ' Runs after InitializeComponent so the resource texts replace the designer texts.
-        TranslateFrom()
+        TranslateForm()
     End Sub
 
-    Private Sub TranslateFrom()
+    Private Sub TranslateForm()
         Me.lblExtension.ToolTip = My.Resources.LanguageStrings.ExtensionTooltip
         Me.cboExtension.ToolTip = My.Resources.LanguageStrings.ExtensionTooltip
         Me.btnAbort.Text = My.Resources.LanguageStrings.FrmMain_AbbrechenToolStripMenuItem_Abort
@@ -47,11 +47,11 @@ Public Class frmLogin
         End If
     End Sub
 
-    Private Sub tbPasswort_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtPasswort.GotFocus
+    Private Sub txtPasswort_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtPasswort.GotFocus
         Me.txtPasswort.SelectAll()
     End Sub
 
-    Private Sub txt_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtUser.KeyUp, txtPasswort.KeyUp, cboExtension.KeyUp
+    Private Sub txt_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtUser.KeyUp, txtPasswort.KeyUp, cboExtension.KeyUp
         If sender Is Me.cboExtension Then
             Me.cboExtension.Properties.Appearance.ForeColor = Color.Black
         End If
@@ -88,7 +88,7 @@ Public Class frmLogin
         End Try
     End Sub
 
-    Private Sub txtExtension_Enter(sender As Object, e As EventArgs) Handles cboExtension.Enter
+    Private Sub cboExtension_Enter(sender As Object, e As EventArgs) Handles cboExtension.Enter
         ' Must match the designer's EditValue placeholder, or the placeholder stays as input.
         If Me.cboExtension.Text = "[optional]" Then
             Me.cboExtension.Text = ""
@@ -120,14 +120,14 @@ Public Class frmLogin
 
         Try
             Me.lblErrorMessage.Text = ""
-            Dim objFritzBox As New TK.FritzBox()
+            Dim box As New TK.FritzBox()
             ' Hostname and Creds are set on the type, not the instance, so they must be set before
             ' GetListOfClientNames reads them.
             TK.FritzBox.Hostname = Common.Config.AppConfigValues.IPPABX
             TK.FritzBox.Creds = New NetworkCredential(Me.txtUser.Text, Me.txtPasswort.Text)
             Try
                 Me.cboExtension.Properties.Items.Clear()
-                Me.cboExtension.Properties.Items.AddRange(objFritzBox.GetListOfClientNames())
+                Me.cboExtension.Properties.Items.AddRange(box.GetListOfClientNames())
                 Me.cboExtension.Enabled = True
             Catch ex As Exception
                 ' On a failed read the extension box stays disabled and the user is asked to check
