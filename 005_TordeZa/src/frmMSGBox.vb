@@ -1,6 +1,6 @@
 Public Class frmMSGBox
 
-    Private closeElledexAfterDisplay As Boolean
+    Private closePhoneAfterDisplay As Boolean
 
     Public Sub New(ByVal prompt As String, ByVal msgStyle As MsgBoxStyle, Optional ByVal closePhoneAfterDisplay As Boolean = False, Optional ByVal title As String = "")
         InitializeComponent()
@@ -18,7 +18,7 @@ Public Class frmMSGBox
         TopMost = True
         TopMost = False 'this setting is needet to set the window over all other apps
         Focus()
-        Me.closeElledexAfterDisplay = closePhoneAfterDisplay
+        Me.closePhoneAfterDisplay = closePhoneAfterDisplay
         ' Only a dialog that will shut the application down stays above other windows.
         If closePhoneAfterDisplay Then
             TopMost = True
@@ -30,12 +30,12 @@ Public Class frmMSGBox
     ''' <summary>
     ''' The value is in milliseconds: 10000 gives the ten-second close.
     ''' </summary>
-    Public Property TimeOutSecounds As Integer = 10000
+    Public Property TimeOutMilliseconds As Integer = 10000
     ''' <summary>
-    ''' The interval is read once, when the form is built, so changing TimeOutSecounds
+    ''' The interval is read once, when the form is built, so changing TimeOutMilliseconds
     ''' afterwards does not alter it.
     ''' </summary>
-    Public WithEvents timer As New Windows.Forms.Timer With {.Interval = TimeOutSecounds}
+    Public WithEvents timer As New Windows.Forms.Timer With {.Interval = TimeOutMilliseconds}
 
     Private Sub SimpleButtonOK_Click(sender As Object, e As EventArgs) Handles SimpleButtonOK.Click
         Me.Close()
@@ -44,7 +44,7 @@ Public Class frmMSGBox
 
     Private Sub timer_Tick(sender As Object, e As EventArgs) Handles timer.Tick
         timer.Stop()
-        If closeElledexAfterDisplay Then
+        If closePhoneAfterDisplay Then
 
             Common.DeactivateLogging = True
 
@@ -58,7 +58,7 @@ Public Class frmMSGBox
     ''' <summary>A box that ends TordeZa ends it however it is closed, also while frmMain is being made.</summary>
     Private Sub frmMSGBox_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         timer.Stop()
-        If closeElledexAfterDisplay Then MainFrm?.ApplicationExit(True)
+        If closePhoneAfterDisplay Then MainFrm?.ApplicationExit(True)
     End Sub
 
     Private Sub SimpleButtonSendMail_Click(sender As Object, e As EventArgs) Handles SimpleButtonSendMail.Click

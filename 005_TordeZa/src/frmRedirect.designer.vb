@@ -21,11 +21,11 @@ Partial Class frmRedirect
     Private Sub InitializeComponent()
     Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmRedirect))
         Me.btnRedirect = New DevExpress.XtraEditors.SimpleButton()
-        Me.SearchLokkUpEdit1 = New DevExpress.XtraEditors.SearchLookUpEdit()
+        Me.SearchLookUpEdit1 = New DevExpress.XtraEditors.SearchLookUpEdit()
         Me.SearchLookUpEdit1View = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.GridColumn2 = New DevExpress.XtraGrid.Columns.GridColumn()
         Me.GridColumn1 = New DevExpress.XtraGrid.Columns.GridColumn()
-        CType(Me.SearchLokkUpEdit1.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.SearchLookUpEdit1.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.SearchLookUpEdit1View, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -38,18 +38,18 @@ Partial Class frmRedirect
         Me.btnRedirect.TabIndex = 2
         Me.btnRedirect.Text = "Redirect"
         '
-        'SearchLokkUpEdit1
+        'SearchLookUpEdit1
         '
-        Me.SearchLokkUpEdit1.Location = New System.Drawing.Point(12, 12)
-        Me.SearchLokkUpEdit1.Name = "SearchLokkUpEdit1"
-        Me.SearchLokkUpEdit1.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.SearchLokkUpEdit1.Properties.DisplayMember = "Name"
-        Me.SearchLokkUpEdit1.Properties.NullText = ""
-        Me.SearchLokkUpEdit1.Properties.PopupSizeable = False
-        Me.SearchLokkUpEdit1.Properties.ValueMember = "Extension"
-        Me.SearchLokkUpEdit1.Properties.View = Me.SearchLookUpEdit1View
-        Me.SearchLokkUpEdit1.Size = New System.Drawing.Size(233, 20)
-        Me.SearchLokkUpEdit1.TabIndex = 1
+        Me.SearchLookUpEdit1.Location = New System.Drawing.Point(12, 12)
+        Me.SearchLookUpEdit1.Name = "SearchLookUpEdit1"
+        Me.SearchLookUpEdit1.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.SearchLookUpEdit1.Properties.DisplayMember = "Name"
+        Me.SearchLookUpEdit1.Properties.NullText = ""
+        Me.SearchLookUpEdit1.Properties.PopupSizeable = False
+        Me.SearchLookUpEdit1.Properties.ValueMember = "Extension"
+        Me.SearchLookUpEdit1.Properties.View = Me.SearchLookUpEdit1View
+        Me.SearchLookUpEdit1.Size = New System.Drawing.Size(233, 20)
+        Me.SearchLookUpEdit1.TabIndex = 1
         '
         'SearchLookUpEdit1View
         '
@@ -81,7 +81,7 @@ Partial Class frmRedirect
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(257, 83)
         Me.Controls.Add(Me.btnRedirect)
-        Me.Controls.Add(Me.SearchLokkUpEdit1)
+        Me.Controls.Add(Me.SearchLookUpEdit1)
         Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", My.MySettings.Default, "frmRedirectLocation", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Location = My.MySettings.Default.frmRedirectLocation
@@ -95,13 +95,13 @@ Partial Class frmRedirect
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Redirect"
         Me.TopMost = True
-        CType(Me.SearchLokkUpEdit1.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.SearchLookUpEdit1.Properties, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.SearchLookUpEdit1View, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents btnRedirect As DevExpress.XtraEditors.SimpleButton
-    Friend WithEvents SearchLokkUpEdit1 As DevExpress.XtraEditors.SearchLookUpEdit
+    Friend WithEvents SearchLookUpEdit1 As DevExpress.XtraEditors.SearchLookUpEdit
     Friend WithEvents SearchLookUpEdit1View As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents GridColumn1 As DevExpress.XtraGrid.Columns.GridColumn
     Friend WithEvents GridColumn2 As DevExpress.XtraGrid.Columns.GridColumn

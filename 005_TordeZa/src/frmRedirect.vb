@@ -7,7 +7,7 @@ Public Class frmRedirect
         ' Runs after InitializeComponent so translated captions replace the designer's defaults.
         TranslateForm()
         NetworkConfig.FillUsers()
-        SearchLokkUpEdit1.Properties.DataSource = Common.Users
+        SearchLookUpEdit1.Properties.DataSource = Common.Users
 
     End Sub
     Public Property RedirectNumber As String
@@ -19,6 +19,6 @@ Public Class frmRedirect
     Private Sub btnRedirect_Click(sender As Object, e As EventArgs) Handles btnRedirect.Click
         ' EditValue is the picked row's Extension; the button's DialogResult closes the dialog
         ' with OK even without a pick.
-        RedirectNumber = CStr(SearchLokkUpEdit1.EditValue)
+        RedirectNumber = CStr(SearchLookUpEdit1.EditValue)
     End Sub
 End Class
