@@ -558,7 +558,7 @@ Public Class Worker
             Dim objApp As Microsoft.Office.Interop.Outlook.Application
             Dim objItem As Microsoft.Office.Interop.Outlook.MailItem
             Dim mailBody As String
-            Dim S As String = ItemSettings.PhoneNumber
+            Dim subjectName As String = ItemSettings.PhoneNumber
             mailBody = "<HTML><BODY><FONT face=Arial size=2>"
 
             Try
@@ -575,13 +575,13 @@ Public Class Worker
                     End If
                     mailBody &= $"<a href={tPath}>{My.Resources.LanguageStrings.Globals_Contacts}-Link</a>{"<br>"}{"<br>"}"
                     ' The subject falls back to the phone number when no name is known.
-                    S = ItemSettings.Contact.FullName
+                    subjectName = ItemSettings.Contact.FullName
                 End If
                 If Not String.IsNullOrEmpty(ItemSettings.Contact.FullName) Then
 
                     'add name part to body
                     mailBody &= $"{My.Resources.LanguageStrings.EMail_Name}: {ItemSettings.Contact.FullName}{"<br>"}"
-                    S = ItemSettings.Contact.FullName
+                    subjectName = ItemSettings.Contact.FullName
                 End If
                 If Not String.IsNullOrEmpty(ItemSettings.Contact.CompanyName) Then mailBody &= $"{My.Resources.LanguageStrings.EMail_Company}: {ItemSettings.Contact.CompanyName}{"<br>"}{"<br>"}"
 
@@ -614,7 +614,7 @@ Public Class Worker
 
                 'insert data
                 With objItem
-                    .Subject = My.Resources.LanguageStrings.EMail_Subject.FormatWith(S)
+                    .Subject = My.Resources.LanguageStrings.EMail_Subject.FormatWith(subjectName)
                     .HTMLBody = mailBody
 
                     .GetInspector.Activate()
@@ -782,23 +782,23 @@ Public Class Worker
                     'Verknüpfungsbug in Outlook, Fehler beim Laden umgehen
                 Else
 
-                    Dim objApp1 As Outlook.Application
-                    objApp1 = (New Outlook.Application)
+                    Dim objApp As Outlook.Application
+                    objApp = New Outlook.Application
 
-                    Dim objNameSpace1 As Outlook.NameSpace
-                    objNameSpace1 = objApp1.GetNamespace("MAPI")
+                    Dim objNameSpace As Outlook.NameSpace
+                    objNameSpace = objApp.GetNamespace("MAPI")
 
 
-                    Dim objTemplatesFolder _
+                    Dim objJournalFolder _
                         As Outlook.Folder
 
 
-                    objTemplatesFolder = CType(objNameSpace1.Session.GetFolderFromID((Config.AppConfigValues.Journalfolder.Rows(0)("EntryID"))), Outlook.Folder)
+                    objJournalFolder = CType(objNameSpace.Session.GetFolderFromID(Config.AppConfigValues.Journalfolder.Rows(0)("EntryID")), Outlook.Folder)
 
 
                     Dim oJournal As Outlook.JournalItem
 
-                    oJournal = CType(objTemplatesFolder.Items.Add, Outlook.JournalItem)
+                    oJournal = CType(objJournalFolder.Items.Add, Outlook.JournalItem)
 
                     With oJournal
                         .Subject = Journal.Subject
@@ -811,7 +811,7 @@ Public Class Worker
                         Try
 
                             For Each c In Journal.LinkList
-                                oJournal.Links.Add(objNameSpace1.Session.GetItemFromID(c))
+                                oJournal.Links.Add(objNameSpace.Session.GetItemFromID(c))
                             Next
                         Catch ex As Exception
 
@@ -1015,9 +1015,9 @@ Public Class Worker
                                 ItemSettings.Contacts = New List(Of ContactItem)
                                 If res IsNot Nothing AndAlso res.Count > 1 Then
                                     Dim list As New List(Of ContactItem)
-                                    For Each number In res
-                                        If number.FullName.Contains("(Adressbuch)") = False AndAlso number.Categories.Contains("ElledexSync") = False Then
-                                            list.Add(number)
+                                    For Each hit In res
+                                        If hit.FullName.Contains("(Adressbuch)") = False AndAlso hit.Categories.Contains("ElledexSync") = False Then
+                                            list.Add(hit)
                                         End If
                                     Next
                                     If list.Count > 0 Then res = list.ToArray
