@@ -84,8 +84,8 @@ Partial Friend Class OLNew
                 tblContacts.TableName = "Index"
                 ' With an empty table there is nothing that could have been deleted in the
                 ' folders. The deleted-items check is skipped on that first run.
-                Dim kiflashback = False
-                If tblContacts.Rows.Count < 1 Then kiflashback = True
+                Dim indexWasEmpty = False
+                If tblContacts.Rows.Count < 1 Then indexWasEmpty = True
 
                 Dim cfg As New dsConfig
                 cfg.LoadConfig()
@@ -143,7 +143,7 @@ Partial Friend Class OLNew
 
                             ' Removing rows for deleted items only makes sense when the table
                             ' already held rows before this run.
-                            If Not kiflashback Then
+                            If Not indexWasEmpty Then
                                 CheckDeletedItems(contactsOL, tblContacts)
                             End If
 
@@ -398,7 +398,6 @@ Partial Friend Class OLNew
                 End If
             Next
 
-            Dim clsTable As Integer = 0
             ' Create table
             Dim table = folder.GetTable()
             Try
@@ -427,8 +426,6 @@ Partial Friend Class OLNew
             ' The newest changed items are read first.
             table.Sort("LastModificationTime", Microsoft.Office.Interop.Outlook.OlSortOrder.olDescending)
 
-            Dim xcount As Integer = 10
-            Dim totalCount As Integer = 0
             While Not table.EndOfTable
 
                 Dim oRow = table.GetNextRow()
@@ -441,7 +438,6 @@ Partial Friend Class OLNew
                         tableContactitem = tbl.NewRow()
                         tbl.Rows.Add(tableContactitem)
                     End If
-                    Dim clsField As Integer = 0
                     For Each cp As KeyValuePair(Of String, MapiProperty) In contactProps
                         Try
 
@@ -469,14 +465,12 @@ Partial Friend Class OLNew
                                 value = Nothing
                             End Try
 
-                            clsField += 1
                         Catch ex As Exception
                         End Try
                     Next
                     tableContactitem("FolderPathName") = foldername
                 Catch ex As Exception
                 End Try
-                totalCount += 1
             End While
             ' AcceptChanges marks all rows unchanged before the DataSet is written.
             tbl.AcceptChanges()
@@ -770,9 +764,9 @@ Partial Friend Class OLNew
     Public Sub CreateJournal(itemsettings As IWorkerItem.Settings, ByRef journalIn As Helper.JournalItem, contact As ContactItem)
         Dim app As Object
         Dim ns As Object
-        Dim contactsFolderOl As Object
+        Dim journalFolderOl As Object
         Dim newjournal As Object
-        Dim ol2 As Object
+        Dim shownJournal As Object
         Try
             app = New Microsoft.Office.Interop.Outlook.Application
             ns = app.GetNamespace("MAPI")
@@ -781,21 +775,21 @@ Partial Friend Class OLNew
             config.LoadConfig()
 
             'Ordner für Journale aus der Config auslesen
-            Dim journalFolders As dsConfig.FolderConfigRow
+            Dim journalFolderRow As dsConfig.FolderConfigRow
             Try
-                journalFolders = CType(config.AppConfig.FirstOrDefault.Journalfolder, dsConfig.FolderConfigDataTable).FirstOrDefault
+                journalFolderRow = CType(config.AppConfig.FirstOrDefault.Journalfolder, dsConfig.FolderConfigDataTable).FirstOrDefault
             Catch ex As Exception
             End Try
 
             Try
-                contactsFolderOl = ns.Session.GetFolderFromID(journalFolders.EntryID, journalFolders.StoreID)
+                journalFolderOl = ns.Session.GetFolderFromID(journalFolderRow.EntryID, journalFolderRow.StoreID)
             Catch
 
             End Try
 
-            If contactsFolderOl Is Nothing Then
+            If journalFolderOl Is Nothing Then
                 Try
-                    contactsFolderOl = ns.Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderJournal)
+                    journalFolderOl = ns.Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderJournal)
                 Catch ex As Exception
                 End Try
             End If
@@ -803,7 +797,7 @@ Partial Friend Class OLNew
             Dim appendcategories As Boolean = False
             Dim isphonelog As Boolean = False
 
-            newjournal = contactsFolderOl.Items.Add
+            newjournal = journalFolderOl.Items.Add
 
             If (config.AppConfig.FirstOrDefault.AddCategoriesFromContactToJournal) Then
                 appendcategories = True
@@ -811,7 +805,7 @@ Partial Friend Class OLNew
             ' A folder whose default message class contains bcm.businessnote gets phone-log items.
             ' These need a parent entity property and the start time copied into the date
             ' properties that exist.
-            If contactsFolderOl.DefaultMessageClass.ToLower.Contains("bcm.businessnote") Then
+            If journalFolderOl.DefaultMessageClass.ToLower.Contains("bcm.businessnote") Then
                 isphonelog = True
             End If
 
@@ -914,9 +908,9 @@ Partial Friend Class OLNew
 
                 'OL-Journal anzeigen, falls Config es erfordert
                 If frmMain.Config.AppConfigValues.JournalOpen Then
-                    ol2 = ns.Session.GetItemFromID(.EntryID)
-                    ol2.StartTimer()
-                    ol2.Display()
+                    shownJournal = ns.Session.GetItemFromID(.EntryID)
+                    shownJournal.StartTimer()
+                    shownJournal.Display()
                 End If
                 'ID in RDO setzen
                 OLNewHelper.SetJournalID(CLng(journalIn.JournalID), newjournal.EntryID.ToString)
@@ -932,8 +926,8 @@ Partial Friend Class OLNew
             End Try
         Finally
             ReleaseComObject(newjournal)
-            ReleaseComObject(ol2)
-            ReleaseComObject(contactsFolderOl)
+            ReleaseComObject(shownJournal)
+            ReleaseComObject(journalFolderOl)
             ReleaseComObject(ns)
             ReleaseComObject(app)
         End Try
@@ -948,9 +942,9 @@ Partial Friend Class OLNew
         ' linked to the contacts and shown on request.
         Dim app As Object
         Dim ns As Object
-        Dim contactsFolderOl As Object
+        Dim tasksFolderOl As Object
         Dim newtask As Object
-        Dim objAppointment As Object
+        Dim shownTask As Object
         Try
             Dim oiPath As String = OLNewHelper.GetElledexEXEPath()
             Dim subject As String = String.Empty
@@ -990,8 +984,8 @@ Partial Friend Class OLNew
                     app = New Microsoft.Office.Interop.Outlook.Application
                     ns = app.GetNamespace("MAPI")
 
-                    contactsFolderOl = ns.Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderTasks)
-                    newtask = contactsFolderOl.Items.Add
+                    tasksFolderOl = ns.Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderTasks)
+                    newtask = tasksFolderOl.Items.Add
                     With newtask
                         'Standartfelder des Tasks ausfüllen
                         .Subject = subject
@@ -1033,8 +1027,8 @@ Partial Friend Class OLNew
                         If diplayAfterCreation Then
                             app = New Microsoft.Office.Interop.Outlook.Application
                             ns = app.GetNamespace("MAPI")
-                            objAppointment = ns.Session.GetItemFromID(.EntryID)
-                            objAppointment.Display()
+                            shownTask = ns.Session.GetItemFromID(.EntryID)
+                            shownTask.Display()
                         End If
                         'ID in RDO setzen
                         OLNewHelper.SetTaskID(CLng(itemsettings.IntCallID), newtask.EntryID.ToString)
@@ -1052,8 +1046,8 @@ Partial Friend Class OLNew
             Logging.AddError("OLNew-Task", ex)
         Finally
             ReleaseComObject(newtask)
-            ReleaseComObject(objAppointment)
-            ReleaseComObject(contactsFolderOl)
+            ReleaseComObject(shownTask)
+            ReleaseComObject(tasksFolderOl)
             ReleaseComObject(ns)
             ReleaseComObject(app)
         End Try
