@@ -177,9 +177,9 @@ Public Class MapiProperties
     ''' property.
     ''' </summary>
     Public Shared Function GetContactProperties(folder As Outlook.Folder) As MapiProperties
-        Dim mapiproperties As New MapiProperties()
+        Dim properties As New MapiProperties()
 
-        With mapiproperties
+        With properties
             .Add("EntryID")
             .Add("CompanyName")
             .Add("LastName")
@@ -197,7 +197,7 @@ Public Class MapiProperties
             .Add("Business2TelephoneNumber")
         End With
 
-        Return mapiproperties
+        Return properties
     End Function
     Public Shared Function GetSQLStringEntryID(folder As Outlook.Folder) As String
 
