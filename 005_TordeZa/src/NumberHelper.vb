@@ -88,7 +88,7 @@ Public Class NumberHelper
             If Common.Config.AppConfigValues.CompanySearch = True And Number.Length > 5 And Common.flagLic = True Then
                 c = 5
             End If
-            Dim originalNumber As String = ""
+            Dim variantNumber As String = ""
             Dim startNumber As String = Number
             ' With company search on, a licence and more than five digits, up to five extra passes
             ' replace the last z digits by one 0 to find a company's main number, e.g. 0301234567
@@ -108,27 +108,27 @@ Public Class NumberHelper
                         If Number.Substring(0, 1) = "0" Then
                             ' Hack 20120608
                             If VorwahlLand = "39" OrElse VorwahlLand = "42" = True Then
-                                originalNumber = String.Format("{0}{1}", VorwahlLand, Number)
+                                variantNumber = String.Format("{0}{1}", VorwahlLand, Number)
                             Else
-                                originalNumber = String.Format("{0}{1}", VorwahlLand, Number.Substring(1))
+                                variantNumber = String.Format("{0}{1}", VorwahlLand, Number.Substring(1))
                             End If
                         Else
                             ' Hack 20120608
                             If VorwahlLand = "39" OrElse VorwahlLand = "42" = True Then
-                                originalNumber = String.Format("{0}{1}{2}", VorwahlLand, Vorwahl, Number)
+                                variantNumber = String.Format("{0}{1}{2}", VorwahlLand, Vorwahl, Number)
                             Else
-                                originalNumber = String.Format("{0}{1}{2}", VorwahlLand, Vorwahl.Substring(1), Number)
+                                variantNumber = String.Format("{0}{1}{2}", VorwahlLand, Vorwahl.Substring(1), Number)
                             End If
                         End If
-                        tmpresult = FindNumber(originalNumber, tbl)
+                        tmpresult = FindNumber(variantNumber, tbl)
                         ' Passing the hits so far excludes contacts already found, so each variant
                         ' adds only new EntryIDs.
-                        RetResults.AddRange(FindNumber(originalNumber, tbl, RetResults.ToArray))
-                        originalNumber = String.Format("00{0}", originalNumber)
-                        RetResults.AddRange(FindNumber(originalNumber, tbl, RetResults.ToArray))
+                        RetResults.AddRange(FindNumber(variantNumber, tbl, RetResults.ToArray))
+                        variantNumber = String.Format("00{0}", variantNumber)
+                        RetResults.AddRange(FindNumber(variantNumber, tbl, RetResults.ToArray))
                         If Number.StartsWith("00") Then
-                            originalNumber = String.Format("{0}", Number.Substring(2))
-                            RetResults.AddRange(FindNumber(originalNumber, tbl, RetResults.ToArray))
+                            variantNumber = String.Format("{0}", Number.Substring(2))
+                            RetResults.AddRange(FindNumber(variantNumber, tbl, RetResults.ToArray))
                         End If
                     End If
                 End If
@@ -136,17 +136,17 @@ Public Class NumberHelper
                 ' of a national number.
                 If Number.Length > 1 AndAlso Not Number.StartsWith("00") Then
                     If Number.Substring(0, 1) = "0" Then
-                        originalNumber = String.Format("{0}{1}", VorwahlLand, Number)
+                        variantNumber = String.Format("{0}{1}", VorwahlLand, Number)
                     Else
-                        originalNumber = String.Format("{0}{1}{2}", VorwahlLand, Vorwahl, Number)
+                        variantNumber = String.Format("{0}{1}{2}", VorwahlLand, Vorwahl, Number)
                     End If
-                    RetResults.AddRange(FindNumber(originalNumber, tbl, RetResults.ToArray))
-                    originalNumber = String.Format("00{0}", originalNumber)
-                    RetResults.AddRange(FindNumber(originalNumber, tbl, RetResults.ToArray))
+                    RetResults.AddRange(FindNumber(variantNumber, tbl, RetResults.ToArray))
+                    variantNumber = String.Format("00{0}", variantNumber)
+                    RetResults.AddRange(FindNumber(variantNumber, tbl, RetResults.ToArray))
                 End If
                 If Number.StartsWith("00") Then
-                    originalNumber = String.Format("{0}", Number.Replace("00" & VorwahlLand, "0"))
-                    RetResults.AddRange(FindNumber(originalNumber, tbl, RetResults.ToArray))
+                    variantNumber = String.Format("{0}", Number.Replace("00" & VorwahlLand, "0"))
+                    RetResults.AddRange(FindNumber(variantNumber, tbl, RetResults.ToArray))
                 End If
                 ' Hack 04032013 exception vorher fehler:Nullreferenz-Ausnahme wbl 0 Index ausserhalb des zulässigen Bereichs
                 Try
@@ -182,14 +182,14 @@ Public Class NumberHelper
         ' code is configured; 4930123 is searched as 030123.
         If number.StartsWith("49") Then number = "0" & number.Substring(2)
         Try
-            Dim which As Integer = 0
+            Dim col_EntryID As Integer = 0
             Dim col_CompanyName As Integer = 1
             Dim col_Fullname As Integer = 2
-            Dim which_Mobil As Integer = 0
+            Dim col_Mobil As Integer = 0
             Try
                 ' IndexOf gives -1 for a missing column, and the row reads below then fail in
                 ' their own Try, leaving that property unset.
-                which = tbl.Columns.IndexOf("EntryID")
+                col_EntryID = tbl.Columns.IndexOf("EntryID")
                 col_Fullname = tbl.Columns.IndexOf("Fullname")
                 col_CompanyName = tbl.Columns.IndexOf("Companyname")
                 If col_CompanyName = -1 Then col_CompanyName = tbl.Columns.IndexOf("Firma")
@@ -197,7 +197,7 @@ Public Class NumberHelper
             Catch ex As Exception
             End Try
             Try
-                which_Mobil = tbl.Columns.IndexOf("MobileTelephoneNumber")
+                col_Mobil = tbl.Columns.IndexOf("MobileTelephoneNumber")
             Catch ex As Exception
             End Try
             ' Doubling single quotes keeps the value a valid DataTable.Select string literal.
@@ -210,7 +210,7 @@ Public Class NumberHelper
                 If col.ColumnName.IndexOf("NUMBER") > -1 OrElse col.ColumnName.IndexOf("Number") > -1 Then
                     sFilter &= String.Format("{0} = '{1}' OR ", col.ColumnName, filterValue)
                 ElseIf col.ColumnName.IndexOf("entryIDColID") <> 0 Then
-                    which = tbl.Columns.IndexOf("EntryID")
+                    col_EntryID = tbl.Columns.IndexOf("EntryID")
                 End If
             Next
             If sFilter <> "" Then
@@ -225,10 +225,10 @@ Public Class NumberHelper
                     Dim contact As New ContactItem
 
                     With contact
-                        Try : .EntryID = r(which).ToString() : Catch : End Try
+                        Try : .EntryID = r(col_EntryID).ToString() : Catch : End Try
                         Try : .FullName = r(col_Fullname).ToString() : Catch : End Try
                         Try : .CompanyName = r(col_CompanyName).ToString() : Catch : End Try
-                        Try : .Mobil = r(which_Mobil).ToString : Catch : End Try
+                        Try : .Mobil = r(col_Mobil).ToString : Catch : End Try
                         Try : .Categories = r(tbl.Columns.IndexOf("Categories")).ToString : Catch : End Try
                     End With
                     If contact.CompanyName = "NotFound" Then contact.CompanyName = ""
