@@ -9,11 +9,11 @@ Module PWDCrypter
     Public Function Crypt(str As String) As String
         Dim cryptStr As String = [String].Empty
         Dim c As Char() = str.ToCharArray()
-        Dim random__1 As New Random()
+        Dim generator As New Random()
         Dim salt As Integer
         ' No character may become a line break, which would split the line the password is saved on.
         Do
-            salt = random__1.[Next](0, 256)
+            salt = generator.[Next](0, 256)
         Loop While c.Any(Function(ch) (Asc(ch) Xor salt) = 10 OrElse (Asc(ch) Xor salt) = 13)
         For Each ch As Char In c
             Dim i As Integer = Asc(ch)
