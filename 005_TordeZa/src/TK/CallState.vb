@@ -50,8 +50,7 @@ Public Class CallState
                     Extension = StringExtensions.Split(msg, ";")(3)
                     MSN = StringExtensions.Split(msg, ";")(4)
                     Number = StringExtensions.Split(msg, ";")(5)
-                    Dim t = StringExtensions.Split(msg, ";")(6)
-                    System.Enum.TryParse(t, True, ConnectionTyp)
+                    System.Enum.TryParse(StringExtensions.Split(msg, ";")(6), True, ConnectionTyp)
 
                 Case "ring"
                     Start = StringExtensions.Split(msg, ";")(0)
@@ -59,8 +58,7 @@ Public Class CallState
                     Outgoing = False
                     Number = StringExtensions.Split(msg, ";")(3)
                     MSN = StringExtensions.Split(msg, ";")(4)
-                    Dim t = StringExtensions.Split(msg, ";")(5)
-                    System.Enum.TryParse(t, True, ConnectionTyp)
+                    System.Enum.TryParse(StringExtensions.Split(msg, ";")(5), True, ConnectionTyp)
                 Case "connect"
                     Start = StringExtensions.Split(msg, ";")(0)
                     State = States.Connected
@@ -79,8 +77,8 @@ Public Class CallState
     End Function
 
     Function DecodeOpenScapeEventsAndUpdateCallState(ByVal msg As String) As Boolean
-        Dim tmp_Xml As Xml.XmlDocument
-        Dim foo1, foo2 As String
+        Dim eventXml As Xml.XmlDocument
+        Dim calling, called As String
         If msg.IsEmptyOrWhiteSpace Then Return False
         If Not msg.ToLower.Contains("<calllist>") Then Return False
         Try
@@ -99,14 +97,14 @@ Public Class CallState
                 Return True
             End If
 
-            tmp_Xml = New Xml.XmlDocument
-            tmp_Xml.LoadXml(msg)
+            eventXml = New Xml.XmlDocument
+            eventXml.LoadXml(msg)
 
-            CallIDStr = tmp_Xml.GetElementsByTagName("CallID.ref").Item(0).InnerText
-            foo1 = tmp_Xml.GetElementsByTagName("Calling").Item(0).InnerText
-            foo2 = tmp_Xml.GetElementsByTagName("Called").Item(0).InnerText
+            CallIDStr = eventXml.GetElementsByTagName("CallID.ref").Item(0).InnerText
+            calling = eventXml.GetElementsByTagName("Calling").Item(0).InnerText
+            called = eventXml.GetElementsByTagName("Called").Item(0).InnerText
 
-            Select Case tmp_Xml.GetElementsByTagName("State").Item(0).InnerText.ToLower
+            Select Case eventXml.GetElementsByTagName("State").Item(0).InnerText.ToLower
                 Case "queued"
                     Start = Now
                     State = States.Dialing
@@ -121,12 +119,12 @@ Public Class CallState
 
             If msg.ToLower.Contains("<f>outgoing</f>") Then
                 Outgoing = True
-                MSN = foo1
-                Number = foo2
+                MSN = calling
+                Number = called
             Else
                 Outgoing = False
-                Number = foo1
-                MSN = foo2
+                Number = calling
+                MSN = called
             End If
             Return True
         Catch ex As Exception
