@@ -176,21 +176,21 @@ Public Class FritzBox
         System.Threading.Tasks.Task.Factory.StartNew(Sub()
                                                          If SetCredentials(errortext) Then
                                                              If UseAlternate Then
-                                                                 Dim error_ = DialingAlternate(number)
-                                                                 If error_.IsNotEmptyOrWhiteSpace Then
-                                                                     DialingAsync(number, error_)
+                                                                 Dim alternateError = DialingAlternate(number)
+                                                                 If alternateError.IsNotEmptyOrWhiteSpace Then
+                                                                     DialingAsync(number, alternateError)
                                                                  End If
                                                              Else
                                                                  Try
-                                                                     Dim Voip = GetVoipService()
+                                                                     Dim voipService = GetVoipService()
                                                                      Dim currentClientName
                                                                      If ClientName.IsNotEmptyOrWhiteSpace Then
-                                                                         Voip.DialGetConfig(currentClientName)
-                                                                         Voip.DialSetConfig(ClientName)
+                                                                         voipService.DialGetConfig(currentClientName)
+                                                                         voipService.DialSetConfig(ClientName)
                                                                      End If
-                                                                     Voip.DialNumber(number)
+                                                                     voipService.DialNumber(number)
                                                                      If ClientName.IsNotEmptyOrWhiteSpace AndAlso ClientName <> currentClientName Then
-                                                                         Voip.DialSetConfig(currentClientName)
+                                                                         voipService.DialSetConfig(currentClientName)
                                                                      End If
                                                                  Catch ex As Exception
                                                                      Save(ex)
@@ -205,14 +205,14 @@ Public Class FritzBox
         System.Threading.Tasks.Task.Factory.StartNew(Sub()
                                                          If SetCredentials(errortext) Then
                                                              If UseAlternate Then
-                                                                 Dim error_ = DropCallAlternate()
-                                                                 If error_.IsNotEmptyOrWhiteSpace Then
-                                                                     DropCallAsync(error_)
+                                                                 Dim alternateError = DropCallAlternate()
+                                                                 If alternateError.IsNotEmptyOrWhiteSpace Then
+                                                                     DropCallAsync(alternateError)
                                                                  End If
                                                              Else
                                                                  Try
-                                                                     Dim Voip = GetVoipService()
-                                                                     Voip.DialHangup()
+                                                                     Dim voipService = GetVoipService()
+                                                                     voipService.DialHangup()
                                                                  Catch ex As Exception
                                                                      Save(ex)
                                                                      DropCallAsync(ex.Message)
@@ -224,13 +224,13 @@ Public Class FritzBox
 
     Public Function GetListOfClientNames() As String()
         Dim listOfNames = New List(Of String)
-        Dim Voip = GetVoipService()
+        Dim voipService = GetVoipService()
         Dim numberofclients As UShort = 0
-        Voip.GetNumberOfClients(numberofclients)
+        voipService.GetNumberOfClients(numberofclients)
         For i As Integer = 0 To numberofclients
             Try
                 Dim newPhoneName As String = ""
-                Voip.GetPhonePort(CUShort(i), newPhoneName)
+                voipService.GetPhonePort(CUShort(i), newPhoneName)
                 If Not String.IsNullOrWhiteSpace(newPhoneName) AndAlso Not listOfNames.Contains(newPhoneName) Then
                     listOfNames.Add(newPhoneName)
                 End If
@@ -272,10 +272,10 @@ Public Class FritzBox
         End If
 
         If Creds.IsNull Then
-            Dim frmNewCrypt = New frmLogin() With {.Text = "FRITZ!Box - {0}".FormatWith(My.Resources.LanguageStrings.LoginData)}
-            With frmNewCrypt
+            Dim loginForm = New frmLogin() With {.Text = "FRITZ!Box - {0}".FormatWith(My.Resources.LanguageStrings.LoginData)}
+            With loginForm
                 .lblErrorMessage.Text = errortext
-                If frmNewCrypt.ShowDialog = Windows.Forms.DialogResult.OK Then
+                If loginForm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     Creds = New NetworkCredential(.txtUser.Text, .txtPasswort.Text)
                     UseAlternate = .cbAlternateFritzBox.Checked
                     ClientName = .cboExtension.Text
@@ -303,9 +303,9 @@ Public Class FritzBox
     Private Function GetVoipService() As Generated.Voip
         SetSSLSecurity()
         If Hostname.IsEmptyOrWhiteSpace Then Hostname = "fritz.box"
-        Dim Voip = New Generated.Voip("https://{0}".FormatWith(Hostname))
-        Voip.SoapHttpClientProtocol.Credentials = Creds
-        Return Voip
+        Dim voipService = New Generated.Voip("https://{0}".FormatWith(Hostname))
+        voipService.SoapHttpClientProtocol.Credentials = Creds
+        Return voipService
     End Function
     Public Function DialingAlternate(number As String) As String
         Try
@@ -317,11 +317,11 @@ Public Class FritzBox
 
             If http Is Nothing Then Return "Missing System DLL!"
 
-            Dim File = "/fon_num/fonbook_list.lua"
+            Dim fonbookPage = "/fon_num/fonbook_list.lua"
             Dim sid = GetSessionID()
-            http.Open("GET", $"http://{Hostname}{File}?dial={number}&sid={sid}", False)
+            http.Open("GET", $"http://{Hostname}{fonbookPage}?dial={number}&sid={sid}", False)
             http.Send()
-            http.Open("GET", $"http://{Hostname}{File}?logout=1&sid={sid}", False)
+            http.Open("GET", $"http://{Hostname}{fonbookPage}?logout=1&sid={sid}", False)
             http.send()
         Catch ex As Exception
             Save(ex, , MsgBoxStyle.Critical)
@@ -339,11 +339,11 @@ Public Class FritzBox
 
             If http Is Nothing Then Return "Missing System DLL!"
 
-            Dim File = "/fon_num/fonbook_list.lua"
+            Dim fonbookPage = "/fon_num/fonbook_list.lua"
             Dim sid = GetSessionID()
-            http.Open("GET", $"http://{Hostname}{File}?Hangup&sid={sid}", False)
+            http.Open("GET", $"http://{Hostname}{fonbookPage}?Hangup&sid={sid}", False)
             http.Send()
-            http.Open("GET", $"http://{Hostname}{File}?logout=1&sid={sid}", False)
+            http.Open("GET", $"http://{Hostname}{fonbookPage}?logout=1&sid={sid}", False)
             http.send()
         Catch ex As Exception
             Save(ex, , MsgBoxStyle.Critical)
