@@ -454,8 +454,7 @@ Class OpenScape
 
     Private Function GetNumberForDialing(number) As String
         Try
-            Dim pureNumber = NumberHelper.GetPureNumber(CStr(number))
-            Return pureNumber
+            Return NumberHelper.GetPureNumber(CStr(number))
         Catch ex As Exception
             Logging.AddError(Me, ex, ,
                              "Die Nummer konnte nicht korrekt formatiert werden.")
