@@ -39,7 +39,7 @@ Public Module Logging
         Task.Factory.StartNew(Sub()
                                   ' Runs on a thread-pool task, so entries from calls in quick
                                   ' succession can reach the file in either order.
-                                  Dim save As Boolean
+                                  Dim retry As Boolean
                                   Dim counter As Integer = 0
                                   Do
                                       'Eintrag speichern...
@@ -55,16 +55,16 @@ Public Module Logging
                                               lstlines.Add("")
                                               WriteTXTFileFromListOfStrings(lstlines, logFilePath)
                                           End SyncLock
-                                          save = False
+                                          retry = False
                                       Catch ex As Exception
-                                          save = True
+                                          retry = True
                                       End Try
 
-                                      If save Then
+                                      If retry Then
                                           counter += 1
                                           System.Threading.Thread.Sleep(1000)
                                       End If
-                                  Loop Until save = False OrElse counter > 10
+                                  Loop Until retry = False OrElse counter > 10
                               End Sub)
     End Sub
     Sub AddError(ex As Exception, ByRef sender As Object, newException As Exception, messageboxstyle As MsgBoxStyle, Optional additionalTextForUserMSGOrLogging As String = Nothing)
@@ -86,7 +86,7 @@ Public Module Logging
             sender = String.Empty
         End If
         Task.Factory.StartNew(Sub()
-                                  Dim save As Boolean
+                                  Dim retry As Boolean
                                   Dim counter As Integer = 0
                                   ' Checked inside the task, so the flag's value when the task
                                   ' starts decides, not its value at the call.
@@ -180,21 +180,21 @@ Public Module Logging
                                                   End If
                                               End If
                                           End If
-                                          ' Any failure in writing or showing sets save. Retries
+                                          ' Any failure in writing or showing sets retry. Retries
                                           ' stop once counter exceeds 10, so at most 11 attempts
                                           ' are made, about one second apart. A retry reruns the
                                           ' whole body, including reading the file and appending
                                           ' the entry.
-                                          save = False
+                                          retry = False
                                       Catch ex As Exception
-                                          save = True
+                                          retry = True
                                       End Try
 
-                                      If save Then
+                                      If retry Then
                                           counter += 1
                                           System.Threading.Thread.Sleep(1000)
                                       End If
-                                  Loop Until save = False OrElse counter > 10
+                                  Loop Until retry = False OrElse counter > 10
                               End Sub)
     End Sub
     ''' <summary>
@@ -259,14 +259,14 @@ Public Module Logging
                     NETFramework = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP").GetSubKeyNames().Max
                     ' The implicit string-to-Integer conversion throws on non-digits; the catch
                     ' then leaves whatever text was last read.
-                    Dim EndlessLoopHelper As Integer = NETFramework.Replace("v", "").Replace(".", "").Substring(0, 2)
-                    If EndlessLoopHelper < 45 Then
+                    Dim frameworkVersion As Integer = NETFramework.Replace("v", "").Replace(".", "").Substring(0, 2)
+                    If frameworkVersion < 45 Then
                         Try
                             NETFramework = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Client").GetValue("Version")
-                            EndlessLoopHelper = NETFramework.Replace(".", "").Substring(0, 2)
+                            frameworkVersion = NETFramework.Replace(".", "").Substring(0, 2)
                         Catch ex As Exception
                         End Try
-                        If EndlessLoopHelper < 45 Then
+                        If frameworkVersion < 45 Then
                             Try
                                 NETFramework = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Client").GetValue("Version")
                             Catch ex As Exception
