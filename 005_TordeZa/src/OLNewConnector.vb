@@ -1120,7 +1120,7 @@ Partial Friend Class OLNew
                 Try
                     ' HTML format is set before HTMLBody is assigned. The requested format is
                     ' applied only afterwards, once the body is in place.
-                    .BodyFormat = 2
+                    .BodyFormat = Microsoft.Office.Interop.Outlook.OlBodyFormat.olFormatHTML
                 Catch ex As Exception
                     Logging.AddError("OlConnector", ex)
                 End Try

@@ -1170,7 +1170,7 @@ Public Class Worker
                 'create instance of Outlook
 
                 outlookConnector.CreateMail(mailBody,
-                    My.Resources.LanguageStrings.EMail_Subject.FormatWith(pName), "", 2)
+                    My.Resources.LanguageStrings.EMail_Subject.FormatWith(pName), "", Outlook.OlBodyFormat.olFormatHTML)
 
             Catch ex As Exception
                 Logging.Save(ex, Me, MsgBoxStyle.Critical, My.Resources.LanguageStrings.ErrorCreateMail)
