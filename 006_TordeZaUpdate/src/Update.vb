@@ -29,25 +29,25 @@ Public Class Update
             Helper.SetLastUpdateCheck()
 
             ' Main versions string
-            Dim minorVersion As String = Helper.GetVersion.Substring(0, 1)
+            Dim mainVersion As String = Helper.GetVersion.Substring(0, 1)
             ' Whole version
             Dim currentVersion As String = Helper.GetVersion
-            ' Check if new main version is available
-            If CheckIfIsNewerVersion(GetNewVersionString(minorVersion, False), currentVersion) Then
-                If InterneVersion = False Then URLUpdateSetup = String.Format(URLUpdateSetup, minorVersion)
-                DownloadAndInstallNewVersion(lic, minorVersion, withOutAskingUser)
+            ' Check if a newer version of the installed main version is available
+            If CheckIfIsNewerVersion(GetNewVersionString(mainVersion, False), currentVersion) Then
+                If InterneVersion = False Then URLUpdateSetup = String.Format(URLUpdateSetup, mainVersion)
+                DownloadAndInstallNewVersion(lic, mainVersion, withOutAskingUser)
                 Return True
             End If
-            ' Check if new minor version is available
-            Dim nextMinorVersion As Integer = CInt(minorVersion)
-            nextMinorVersion += 1
-            Dim nextMinorVersionString As String = GetNewVersionString(nextMinorVersion)
-            If Not String.IsNullOrWhiteSpace(nextMinorVersionString) AndAlso CheckIfIsNewerVersion(nextMinorVersionString, currentVersion) Then
+            ' Check if the next main version is available
+            Dim nextMainVersion As Integer = CInt(mainVersion)
+            nextMainVersion += 1
+            Dim nextMainVersionString As String = GetNewVersionString(nextMainVersion)
+            If Not String.IsNullOrWhiteSpace(nextMainVersionString) AndAlso CheckIfIsNewerVersion(nextMainVersionString, currentVersion) Then
                 UpgradeableVersionInstalled = True
                 If InterneVersion = False Then
-                    URLUpdateSetup = String.Format(URLUpdateSetup, nextMinorVersion.ToString)
+                    URLUpdateSetup = String.Format(URLUpdateSetup, nextMainVersion.ToString)
                 End If
-                DownloadAndInstallNewVersion(lic, nextMinorVersion.ToString, withOutAskingUser)
+                DownloadAndInstallNewVersion(lic, nextMainVersion.ToString, withOutAskingUser)
                 Return True
             End If
 
@@ -58,19 +58,19 @@ Public Class Update
     End Function
 
 
-    Public Shared Sub DownloadAndInstallNewVersion(lic As Boolean, minorversion As String, Optional withOutAskingUser As Boolean = False)
-        Using Frm = New frmUpdater(lic, Helper.GetVersion, GetNewVersionString(minorversion, True), withOutAskingUser)
+    Public Shared Sub DownloadAndInstallNewVersion(lic As Boolean, mainVersion As String, Optional withOutAskingUser As Boolean = False)
+        Using Frm = New frmUpdater(lic, Helper.GetVersion, GetNewVersionString(mainVersion, True), withOutAskingUser)
             Frm.ShowDialog()
         End Using
 
     End Sub
 
-    Friend Shared Function GetNewVersionString(minorVersion As String, Optional withDate As Boolean = False) As String
+    Friend Shared Function GetNewVersionString(mainVersion As String, Optional withDate As Boolean = False) As String
         If Not InterneVersion AndAlso String.IsNullOrWhiteSpace(UpdateTXT) Then UpdateTXT = GetContentFromURLUpdateTXTNew()
         If String.IsNullOrWhiteSpace(UpdateTXT) Then UpdateTXT = GetContentFromURLUpdateTXT()
         Try
             If Not String.IsNullOrWhiteSpace(UpdateTXT) Then
-                Dim m As Match = Regex.Match(UpdateTXT, String.Format("Version\s+(?'version'{0}[\d\.]+).+Stand:*\s*(?'stand'[\d\.]+)", minorVersion))
+                Dim m As Match = Regex.Match(UpdateTXT, String.Format("Version\s+(?'version'{0}[\d\.]+).+Stand:*\s*(?'stand'[\d\.]+)", mainVersion))
                 Dim version As String = m.Groups("version").Value
                 Dim stand As String = m.Groups("stand").Value
                 If withDate Then Return String.Format("{0} (Stand: {1})", version, stand) Else Return version
