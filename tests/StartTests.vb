@@ -96,6 +96,8 @@ Public Class SettingsTests
         seed.LoadConfig()
         seed.AppConfigValues.IPPABX = "pbx.example"
         seed.AppConfigValues.LizenzName = "Muster GmbH"
+        ' No folders: a folder that an earlier test left would raise a second box on another thread.
+        seed.FolderConfig.Clear()
         seed.SaveConfig()
         File.Delete(dsConfig.ConfigFilePath(Nothing) & ".bak")
 
