@@ -71,12 +71,18 @@ End Class
 <Collection("TordeZa")>
 Public Class SettingsTests
 
+    ''' <summary>Seeds the Outlook stand-in's contacts folder, which the start finds, so that no box opens on another thread.</summary>
+    Private Shared Sub AddContactsFolder(cfg As dsConfig)
+        Dim f = New Microsoft.Office.Interop.Outlook.Application().Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderContacts)
+        cfg.FolderConfig.AddFolderConfigRow(f.FolderPath, f.EntryID, f.StoreID, "Outlook", Date.Today)
+    End Sub
+
     <Fact>
     Public Sub RemoveAllFolders_ClearsFoldersAndTheContactIndex()
         Dim seed As New dsConfig
         seed.LoadConfig()
         seed.FolderConfig.Clear()
-        seed.FolderConfig.AddFolderConfigRow("\\Mailbox\Kontakte", "E1", "S1", "Outlook", Date.Today)
+        AddContactsFolder(seed)
         seed.SaveConfig()
         File.WriteAllText(Common.FilePathContactsXMLLocal, "<NewDataSet/>")
 
@@ -130,7 +136,7 @@ Public Class SettingsTests
         seed.LoadConfig()
         seed.AppConfigValues.ShowIndexingCompleted = False
         seed.FolderConfig.Clear()
-        seed.FolderConfig.AddFolderConfigRow("\\Mailbox\Kontakte", "E1", "S1", "Outlook", Date.Today)
+        AddContactsFolder(seed)
         seed.SaveConfig()
         Using ds As New DataSet, tbl = ds.Tables.Add("Index")
             For Each col In {"ENTRYID", "Fullname", "BusinessTelephoneNumber"}
